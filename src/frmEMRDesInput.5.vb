@@ -331,7 +331,7 @@ Partial Public Class frmEMRDesInput
 			gisTableName = Trim((DR(0)) & "")
 			'입원번호 or 외래접수번호에 따른 차트별(환자별) 조각조각 지우기
 			'정리 Option을 이용하여 해당기간의 입원환자조각을 지우기
-			If Mid(gisTableName, 6, 6) < Left(Symd, 6) Or Mid(gisTableName, 6, 6) > Left(Eymd, 6) Then
+			If Mid(gisTableName, 6, 6) < Microsoft.VisualBasic.Left(Symd, 6) Or Mid(gisTableName, 6, 6) > Microsoft.VisualBasic.Left(Eymd, 6) Then
 			Else
 				' The 9 characters after the two-letter prefix name the companion tables, so "gi"
 				' plus a suffix pairs with "gc", "gs", "gn", "ge", "gt" and "gy" plus the same

@@ -6,14 +6,6 @@ Partial Public Class frmEMRDesInput
     Inherits DevComponents.DotNetBar.OfficeForm
 
     ''' <summary>
-    ''' Appending "" turns Nothing into an empty string before escaping. The result is only placed
-    ''' inside single quotes in the queries below.
-    ''' </summary>
-    Private Function EscapeSqlValue(ByVal value As String) As String
-        Return MySqlHelper.EscapeString(value & "")
-    End Function
-
-    ''' <summary>
     ''' Runs wardToDesSub once for each kind listed under group 03. Returns True if at least one
     ''' kind inserted at least one row. A kind is skipped when its table check returns False, and a
     ''' kind code not listed here is ignored.
