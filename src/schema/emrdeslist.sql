@@ -1,0 +1,20 @@
+CREATE TABLE emrdeslist (
+  edl_auto INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+  edl_ymd VARCHAR(8) NOT NULL DEFAULT '',
+  edl_gubun VARCHAR(2) NOT NULL DEFAULT '',
+  edl_symd VARCHAR(8) NOT NULL DEFAULT '',
+  edl_eymd VARCHAR(8) NOT NULL DEFAULT '',
+  edl_gubunname VARCHAR(50) NOT NULL DEFAULT '',
+  edl_count INT NOT NULL DEFAULT 0,
+  edl_reason VARCHAR(200) NOT NULL DEFAULT '',
+  edl_operator VARCHAR(50) NOT NULL DEFAULT '',
+  edl_username VARCHAR(20) NOT NULL DEFAULT '',
+  edl_desdate VARCHAR(14) NOT NULL DEFAULT '',
+  edl_computer VARCHAR(50) NOT NULL DEFAULT '',
+  edl_etc1 VARCHAR(50) NOT NULL DEFAULT '',
+  edl_etc2 VARCHAR(50) NOT NULL DEFAULT '',
+  edl_etc3 VARCHAR(50) NOT NULL DEFAULT '',
+  edl_etc4 VARCHAR(50) NOT NULL DEFAULT '',
+  edl_etc5 VARCHAR(50) NOT NULL DEFAULT '',
+  KEY edl_ymd (edl_ymd, edl_gubun)
+) DEFAULT CHARSET = utf8mb4

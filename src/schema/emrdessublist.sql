@@ -1,0 +1,23 @@
+CREATE TABLE emrdessublist (
+  edsl_auto INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+  edsl_edlauto INT NOT NULL DEFAULT 0,
+  edsl_chart VARCHAR(10) NOT NULL DEFAULT '',
+  edsl_gubun VARCHAR(2) NOT NULL DEFAULT '',
+  edsl_kind VARCHAR(4) NOT NULL DEFAULT '',
+  edsl_symd VARCHAR(8) NOT NULL DEFAULT '',
+  edsl_eymd VARCHAR(8) NOT NULL DEFAULT '',
+  edsl_count INT NOT NULL DEFAULT 0,
+  edsl_gubunname VARCHAR(50) NOT NULL DEFAULT '',
+  edsl_kindname VARCHAR(50) NOT NULL DEFAULT '',
+  edsl_databasename VARCHAR(50) NOT NULL DEFAULT '',
+  edsl_tablename VARCHAR(50) NOT NULL DEFAULT '',
+  edsl_suname VARCHAR(50) NOT NULL DEFAULT '',
+  edsl_sex VARCHAR(1) NOT NULL DEFAULT '',
+  edsl_birthday VARCHAR(8) NOT NULL DEFAULT '',
+  edsl_etc1 VARCHAR(50) NOT NULL DEFAULT '',
+  edsl_etc2 VARCHAR(50) NOT NULL DEFAULT '',
+  edsl_etc3 VARCHAR(50) NOT NULL DEFAULT '',
+  edsl_etc4 VARCHAR(50) NOT NULL DEFAULT '',
+  edsl_etc5 VARCHAR(50) NOT NULL DEFAULT '',
+  KEY edsl_edlauto (edsl_edlauto, edsl_chart)
+) DEFAULT CHARSET = utf8mb4
