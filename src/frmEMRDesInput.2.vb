@@ -36,9 +36,9 @@ Partial Public Class frmEMRDesInput
 
     Public Function firstSetting() As Boolean
         Dim IRt As Boolean = False
-        datePicker.Value = Format(Date.Now, "yyyy-MM-dd")
-        startDatePicker.Value = Format(Date.Now, "yyyy-MM-dd")
-        endDatePicker.Value = Format(Date.Now, "yyyy-MM-dd")
+        dtpYmd.Value = Format(Date.Now, "yyyy-MM-dd")
+        dtpSymd.Value = Format(Date.Now, "yyyy-MM-dd")
+        dtpEymd.Value = Format(Date.Now, "yyyy-MM-dd")
 
         AddComboGubun()
 
@@ -58,11 +58,15 @@ Partial Public Class frmEMRDesInput
             ' date, so the end date is hidden.
             Case "01", "02", "03", "04", "10"
                 lblKigan.Text = "조회기간"
-                endDatePicker.Visible = True
+                dtpEymd.Visible = True
             Case Else
                 lblKigan.Text = "기준일자"
-                endDatePicker.Visible = False
+                dtpEymd.Visible = False
         End Select
+    End Sub
+
+    Private Sub cmbGubun_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbGubun.SelectedIndexChanged
+        gubunSetting()
     End Sub
 
     ''' <summary>
@@ -288,7 +292,7 @@ Partial Public Class frmEMRDesInput
     ''' </summary>
     Private Function desGubun00Destruction(ByVal edlR As emrDesListRecord, Chart As String) As Boolean
         Dim SQL As String, emrT As DataTable, edslR As New emrDesSubListRecord
-        secondProgressBar.Value = 0
+        Bar.Value = 0
         SQL = " SELECT * FROM emrdessublist" + COMNAME + " "
         SQL = SQL + " WHERE edsl_gubun = '" & MySqlHelper.EscapeString(edlR.Gubun & "") & "' "
         SQL = SQL + " AND edsl_chart = '" & MySqlHelper.EscapeString(Chart & "") & "' "
@@ -338,7 +342,7 @@ Partial Public Class frmEMRDesInput
                 SQL = " DELETE FROM wj "
                 SQL = SQL + " WHERE wj_chart = '" & sChart & "' "
                 My_EXECUTE(myCon, SQL, WSREC.DBDir)
-                secondProgressBar.Value = CLng((iPBarvalue / PBarmax) * 100)
+                Bar.Value = CLng((iPBarvalue / PBarmax) * 100)
             Next
 
             emrT = Nothing
