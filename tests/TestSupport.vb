@@ -91,6 +91,29 @@ Public Class TestSupport
         Return shown
     End Function
 
+    Public Shared SuggestedName As String
+
+    ''' <summary>Answers a save dialog: notes the name it suggests, types the path and presses Save.</summary>
+    Public Shared Function SaveTo(ByVal fileName As String) As Action(Of Form)
+        If File.Exists(fileName) Then File.Delete(fileName)
+        Return Sub(dlg)
+                   Dim box As ComboBox = dlg.Controls.OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".xlsx"))
+                   SuggestedName = box.Text
+                   box.Text = fileName
+                   dlg.Controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>The rows of an .xlsx file, the first being the column labels.</summary>
+    Public Shared Function ExcelRows(ByVal fileName As String) As List(Of String())
+        Return MiniExcelLibs.MiniExcel.QueryAsDataTable(fileName, useHeaderRow:=False).Rows.Cast(Of DataRow).Select(Function(r) r.ItemArray.Select(Function(v) Convert.ToString(v)).ToArray()).ToList()
+    End Function
+
+    Public Shared Function PrintCount() As Integer
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "galbeVan-print")
+        Return If(Directory.Exists(folder), Directory.GetFiles(folder).Length, 0)
+    End Function
+
     ''' <summary>The text file that the last print wrote.</summary>
     Public Shared Function LastPrint() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "galbeVan-print")
