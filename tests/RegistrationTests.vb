@@ -3,15 +3,15 @@ Imports pelnodexModCommon.modCommon
 
 ''' <summary>The registration window frmEMRDesInput: choosing a category, 조회 of each category's
 ''' candidates into the work tables, the checks, the reason list, 엑셀, 출력 and 종료.</summary>
-Public Class CollectTests
+Partial Public Class RegistrationTests
     Implements IDisposable
 
     Private ReadOnly frm As New frmEMRDesInput
 
     Public Sub New()
         TestSupport.SignIn()
-        TestSupport.Empty("cs2002", "wj", "emrdeslist")
-        For Each p In {({"A100", "김환자", "M", "19500101"}), ({"B200", "이환자", "F", "19601231"})}
+        TestSupport.Empty("cs2002", "wj", "it", "emrdeslist", "emrdessublist")
+        For Each p In {({"1234", "김환자", "M", "19500101"}), ({"1500", "이환자", "F", "19601231"})}
             TestSupport.Exec("cs2002", "INSERT INTO wj (wj_chart, wj_suname, wj_sex, wj_birthday, wj_fymd, wj_lymd) VALUES (@0, @1, @2, @3, '20000101', '20100115')", p(0), p(1), p(2), p(3))
         Next
         frm.firstSetting()
@@ -45,12 +45,12 @@ Public Class CollectTests
 
     <Fact>
     Public Sub Category00ListsTheRegistryByLastVisit()
-        TestSupport.Exec("cs2002", "UPDATE wj SET wj_lymd = '20100125' WHERE wj_chart = 'B200'")
+        TestSupport.Exec("cs2002", "UPDATE wj SET wj_lymd = '20100125' WHERE wj_chart = '1500'")
         frm.cmbGubun.SelectedIndex = 0
         Assert.Equal("기준일자", frm.lblKigan.Text)
         Assert.False(frm.dtpEymd.Visible)
 
-        Assert.Equal({"A100|김환자|M|1950-01-01|00 환자명부(인적사항)(10년)|01 환자명부|2000-01-01|2010-01-15|1"}, Collect("00"))
+        Assert.Equal({"1234|김환자|M|1950-01-01|00 환자명부(인적사항)(10년)|01 환자명부|2000-01-01|2010-01-15|1"}, Collect("00"))
         Assert.Equal(1, TestSupport.Scalar("test", "SELECT COUNT(*) FROM emrdeslist" & COMNAME))
         Assert.Equal("00", TestSupport.Scalar("test", "SELECT edl_gubun FROM emrdeslist" & COMNAME))
         Assert.Equal(1, TestSupport.Scalar("test", "SELECT COUNT(*) FROM emrdessublist" & COMNAME))
@@ -62,17 +62,17 @@ Public Class CollectTests
         TestSupport.Empty("mis002", "jr201001")
         TestSupport.Empty("cs2002", "progressnote", "odr", "consult", "d00002000", "hd00002000", "sn2010")
         For Each ymd As String In {"20100111", "20100119", "20100125"}
-            TestSupport.Exec("jinryo001", "INSERT INTO jr201001 (jr_chart, jr_ymd) VALUES ('A100', @0)", ymd)
+            TestSupport.Exec("jinryo001", "INSERT INTO jr201001 (jr_chart, jr_ymd) VALUES ('1234', @0)", ymd)
         Next
-        TestSupport.Exec("mis002", "INSERT INTO jr201001 (jr_chart, jr_ymd) VALUES ('B200', '20100112'), ('B200', '20100105')")
-        TestSupport.Exec("cs2002", "INSERT INTO progressnote (prog_chart, prog_gubun, prog_ymd) VALUES ('A100', 'A', '20100115'), ('A100', 'B', '20100115'), ('A100', 'B', '20100116'), ('A100', 'A', '20100121')")
+        TestSupport.Exec("mis002", "INSERT INTO jr201001 (jr_chart, jr_ymd) VALUES ('1500', '20100112'), ('1500', '20100105')")
+        TestSupport.Exec("cs2002", "INSERT INTO progressnote (prog_chart, prog_gubun, prog_ymd) VALUES ('1234', 'A', '20100115'), ('1234', 'B', '20100115'), ('1234', 'B', '20100116'), ('1234', 'A', '20100121')")
         For Each t In {({"odr", "or"}), ({"consult", "con"}), ({"d00002000", "dd"}), ({"hd00002000", "dd"}), ({"sn2010", "sn"})}
-            TestSupport.Exec("cs2002", $"INSERT INTO {t(0)} ({t(1)}_chart, {t(1)}_ymd) VALUES ('A100', '20100115'), ('A100', '20100109')")
+            TestSupport.Exec("cs2002", $"INSERT INTO {t(0)} ({t(1)}_chart, {t(1)}_ymd) VALUES ('1234', '20100115'), ('1234', '20100109')")
         Next
 
-        Assert.Equal({"A100 01 진료기록 2", "A100 02 경과기록 1", "A100 03 의사지시기록 2", "A100 04 PRN 1", "A100 05 협진기록 1",
-                      "A100 06 과거내역 1", "A100 07 수납내역 1", "A100 16 한방과거내역 1", "B200 11 한방진료기록 1"}, Kinds(Collect("01")))
-        Assert.Equal("A100|김환자|M|1950-01-01|01 진료기록(10년)|01 진료기록|2010-01-11|2010-01-19|2", Collect("01")(0))
+        Assert.Equal({"1234 01 진료기록 2", "1234 02 경과기록 1", "1234 03 의사지시기록 2", "1234 04 PRN 1", "1234 05 협진기록 1",
+                      "1234 06 과거내역 1", "1234 07 수납내역 1", "1234 16 한방과거내역 1", "1500 11 한방진료기록 1"}, Kinds(Collect("01")))
+        Assert.Equal("1234|김환자|M|1950-01-01|01 진료기록(10년)|01 진료기록|2010-01-11|2010-01-19|2", Collect("01")(0))
     End Sub
 
     <Fact>
@@ -80,21 +80,21 @@ Public Class CollectTests
         Dim tables As String() = {"gd01", "hgd01", "gd02", "gd03", "hgd03", "gd04", "hgd02", "gd05", "gd09"}
         For Each t As String In tables
             TestSupport.Empty("cs2002", t)
-            TestSupport.Exec("cs2002", $"INSERT INTO {t} (gd_chart, gd_ymd) VALUES ('A100', '20100115'), ('B200', '20100121')")
+            TestSupport.Exec("cs2002", $"INSERT INTO {t} (gd_chart, gd_ymd) VALUES ('1234', '20100115'), ('1500', '20100121')")
         Next
-        Assert.Equal({"A100 10 약국처리기록 1", "A100 16 탕제실기록 1", "A100 20 주사실처리기록 1", "A100 30 검사실처리기록 1", "A100 36 한방검사실처리기록 1",
-                      "A100 40 물리치료실처리기록 1", "A100 46 한방물리치료실처리기록 1", "A100 50 방사선실처리기록 1", "A100 90 방사선판독기록 1"}, Kinds(Collect("02")))
+        Assert.Equal({"1234 10 약국처리기록 1", "1234 16 탕제실기록 1", "1234 20 주사실처리기록 1", "1234 30 검사실처리기록 1", "1234 36 한방검사실처리기록 1",
+                      "1234 40 물리치료실처리기록 1", "1234 46 한방물리치료실처리기록 1", "1234 50 방사선실처리기록 1", "1234 90 방사선판독기록 1"}, Kinds(Collect("02")))
     End Sub
 
     <Fact>
     Public Sub Category03ListsTheWardTables()
         For Each t In WardTables
             TestSupport.Empty("cs2002", t(0))
-            TestSupport.Exec("cs2002", $"INSERT INTO {t(0)} ({t(1)}_chart, {t(1)}_ymd) VALUES ('B200', '20100110'), ('B200', '20100120'), ('A100', '20100109')")
+            TestSupport.Exec("cs2002", $"INSERT INTO {t(0)} ({t(1)}_chart, {t(1)}_ymd) VALUES ('1500', '20100110'), ('1500', '20100120'), ('1234', '20100109')")
         Next
-        Assert.Equal({"B200 01 간호기록 2", "B200 02 투약주사기록 2", "B200 03 바이탈사인지 2", "B200 04 간호처치기록 2", "B200 05 임상관찰기록 2", "B200 06 I/O Sheet 2",
-                      "B200 21 입퇴원간호기록 2", "B200 22 입퇴원기록지 2", "B200 23 간원서 2", "B200 24 간호력(정신과) 2", "B200 31 한방투약기록 2",
-                      "B200 51 장기요양점검표 2", "B200 52 폐렴점검표 2", "B200 53 패혈증점검표 2"}, Kinds(Collect("03")))
+        Assert.Equal({"1500 01 간호기록 2", "1500 02 투약주사기록 2", "1500 03 바이탈사인지 2", "1500 04 간호처치기록 2", "1500 05 임상관찰기록 2", "1500 06 I/O Sheet 2",
+                      "1500 21 입퇴원간호기록 2", "1500 22 입퇴원기록지 2", "1500 23 간원서 2", "1500 24 간호력(정신과) 2", "1500 31 한방투약기록 2",
+                      "1500 51 장기요양점검표 2", "1500 52 폐렴점검표 2", "1500 53 패혈증점검표 2"}, Kinds(Collect("03")))
     End Sub
 
     Public Shared ReadOnly WardTables As String()() = {({"ns", "ns"}), ({"md", "md"}), ({"vs", "vs"}), ({"ntp", "ntp"}), ({"nstpr", "ntpr"}), ({"nsiosheet", "io"}), ({"ins", "ins"}),
@@ -103,8 +103,8 @@ Public Class CollectTests
     <Fact>
     Public Sub Category04ListsCertificatesByFormWithDcInRed()
         TestSupport.Empty("cs2002", "certificatelist")
-        TestSupport.Exec("cs2002", "INSERT INTO certificatelist (cl_chart, cl_dc, cl_form, cl_balhang) VALUES ('A100', '0', '0101', '20100111'), ('A100', '0', '0101', '20100112'), ('A100', '1', '0101', '20100113'), ('A100', '0', '0201', '20100125')")
-        Assert.Equal({"A100 0101 일반진단서 2", "A100 0101 일반진단서 (DC)  1"}, Kinds(Collect("04")))
+        TestSupport.Exec("cs2002", "INSERT INTO certificatelist (cl_chart, cl_dc, cl_form, cl_balhang) VALUES ('1234', '0', '0101', '20100111'), ('1234', '0', '0101', '20100112'), ('1234', '1', '0101', '20100113'), ('1234', '0', '0201', '20100125')")
+        Assert.Equal({"1234 0101 일반진단서 2", "1234 0101 일반진단서 (DC)  1"}, Kinds(Collect("04")))
         Assert.Equal(Color.Red, frm.sprList.Sheets(0).Cells(1, 5).ForeColor)
         Assert.Equal(Color.Black, frm.sprList.Sheets(0).Cells(0, 5).ForeColor)
     End Sub
@@ -113,10 +113,10 @@ Public Class CollectTests
     Public Sub Category10ListsTheClaimMonthTables()
         TestSupport.Empty("gdisk001", "gi001201001")
         TestSupport.Empty("setup38_002", "gi002201001")
-        TestSupport.Exec("gdisk001", "INSERT INTO gi001201001 (gi_chart, gi_weibgu, gi_inymd, gi_chymd, gi_teymd) VALUES ('A100', '1', '', '20100105', '20100118'), ('B200', '2', '20100112', '', '')")
-        TestSupport.Exec("setup38_002", "INSERT INTO gi002201001 (gi_chart, gi_weibgu, gi_inymd) VALUES ('B200', '2', '20100114')")
+        TestSupport.Exec("gdisk001", "INSERT INTO gi001201001 (gi_chart, gi_weibgu, gi_inymd, gi_chymd, gi_teymd) VALUES ('1234', '1', '', '20100105', '20100118'), ('1500', '2', '20100112', '', '')")
+        TestSupport.Exec("setup38_002", "INSERT INTO gi002201001 (gi_chart, gi_weibgu, gi_inymd) VALUES ('1500', '2', '20100114')")
         Dim shown As List(Of String) = Collect("10")
-        Assert.Equal({"A100 01 청구명세서 1", "B200 01 청구명세서 1", "B200 01 청구명세서 1"}, Kinds(shown))
+        Assert.Equal({"1234 01 청구명세서 1", "1500 01 청구명세서 1", "1500 01 청구명세서 1"}, Kinds(shown))
         Assert.EndsWith("|2010-01-05|2010-01-18|1", shown(0))
     End Sub
 
@@ -128,7 +128,7 @@ Public Class CollectTests
         Collect("04", #1/20/2010#, #1/10/2010#)
         Assert.Equal("시작일자가 종료일자보다 큽니다.", TestSupport.Messages.Last())
 
-        TestSupport.Exec("cs2002", "INSERT INTO certificatelist (cl_chart, cl_dc, cl_form, cl_balhang) VALUES ('A100', '0', '0101', @0)", Format(Date.Today, "yyyyMMdd"))
+        TestSupport.Exec("cs2002", "INSERT INTO certificatelist (cl_chart, cl_dc, cl_form, cl_balhang) VALUES ('1234', '0', '0101', @0)", Format(Date.Today, "yyyyMMdd"))
         Dim question As String = ""
         Assert.True(TestSupport.WithDialog(Sub(dlg)
                                                question = dlg.Text & " " & String.Join(" ", dlg.Controls.OfType(Of Button).Select(Function(b) b.Text))
@@ -164,14 +164,14 @@ Public Class CollectTests
         Assert.Equal("의무기록파기등록(환자명부(인적사항)(10년)).xlsx", TestSupport.SuggestedName)
         Dim sheet As List(Of String()) = TestSupport.ExcelRows(file)
         Assert.Equal({"차트번호", "수진자명", "성"}, sheet(0).Take(3))
-        Assert.Equal({"A100", "김환자", "M"}, sheet(1).Take(3))
+        Assert.Equal({"1234", "김환자", "M"}, sheet(1).Take(3))
 
         frm.btnPrint.PerformClick()
         Dim page As String = TestSupport.LastPrint()
         Assert.Contains("의 무 기 록 파 기 등 록", page)
         Assert.Contains("파기구분: 환자명부(인적사항)(10년)", page)
         Assert.Contains("조회기간: 2010-01-10 ~ 2010-01-20", page)
-        Assert.Contains("A100" & vbTab & "김환자", page)
+        Assert.Contains("1234" & vbTab & "김환자", page)
 
         frm.cmdExit.PerformClick()
         Assert.True(frm.IsDisposed)
