@@ -125,6 +125,14 @@ Namespace DevComponents.DotNetBar.Controls
     Public Class ComboBoxEx
         Inherits ComboBox
         Public Property Style As eDotNetBarStyle
+
+        ''' <summary>The designer sets owner drawing, so the items are drawn here.</summary>
+        Protected Overrides Sub OnDrawItem(ByVal e As DrawItemEventArgs)
+            e.DrawBackground()
+            If e.Index >= 0 Then TextRenderer.DrawText(e.Graphics, GetItemText(Items(e.Index)), e.Font, e.Bounds, e.ForeColor, TextFormatFlags.Left Or TextFormatFlags.VerticalCenter)
+            e.DrawFocusRectangle()
+            MyBase.OnDrawItem(e)
+        End Sub
     End Class
 
 End Namespace
