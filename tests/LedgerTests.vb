@@ -19,9 +19,7 @@ Public Class LedgerTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            f.Close()
-        Next
+        TestSupport.CloseForms()
     End Sub
 
     Private Sub Search(ByVal fromYmd As Date, ByVal toYmd As Date)

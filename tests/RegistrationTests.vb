@@ -19,9 +19,7 @@ Partial Public Class RegistrationTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            f.Close()
-        Next
+        TestSupport.CloseForms()
     End Sub
 
     ''' <summary>Chooses the category, sets the period, presses 조회 and returns the rows shown.</summary>

@@ -7,8 +7,8 @@ Public Class StartTests
         Dim title As String = "", label As String = "", fromDate As Date
         Dim shown As Boolean = TestSupport.WithDialog(Sub(frm)
                                                           title = frm.Text
-                                                          label = TestSupport.Find(Of Label)(frm, "lblTitle").Text
-                                                          fromDate = TestSupport.Find(Of DateTimePicker)(frm, "dtpSymd").Value
+                                                          label = CType(frm, frmEMRDestruction).lblTitle.Text
+                                                          fromDate = CType(frm, frmEMRDestruction).dtpSymd.Value
                                                           frm.Close()
                                                       End Sub,
                                                       Sub() Main({"emr01"}))

@@ -58,12 +58,10 @@ Public Class TestSupport
         Next
     End Sub
 
-    Public Shared Function Find(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
-        Return CType(frm.Controls.Find(name, True)(0), T)
-    End Function
-
-    Public Shared Sub Click(ByVal frm As Form, ByVal buttonName As String)
-        Find(Of Button)(frm, buttonName).PerformClick()
+    Public Shared Sub CloseForms()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            f.Close()
+        Next
     End Sub
 
     ''' <summary>
