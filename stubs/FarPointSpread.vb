@@ -257,10 +257,6 @@ Namespace FarPoint.Win.Spread
             _grid = grid
         End Sub
 
-        Public Function [Get](ByVal row As Integer, ByVal column As Integer) As Cell
-            Return Me(row, column)
-        End Function
-
         Default Public ReadOnly Property Item(ByVal row As Integer, ByVal column As Integer) As Cell
             Get
                 Return New Cell(_grid.Rows(row).Cells(column))
