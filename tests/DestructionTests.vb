@@ -22,43 +22,38 @@ Partial Public Class RegistrationTests
                                   "(SELECT COUNT(*) FROM emrdessublist WHERE edsl_edlauto = edl_auto)) FROM emrdeslist")
     End Function
 
-    Private Sub Insert(ByVal db As String, ByVal table As String, ByVal prefix As String, ParamArray rows() As String)
-        TestSupport.Empty(db, table)
-        For Each r As String In rows
-            TestSupport.Exec(db, $"INSERT INTO {table} ({prefix}_chart, {prefix}_ymd) VALUES (@0, @1)", r.Split("@"c)(0), r.Split("@"c)(1))
-        Next
-    End Sub
-
     <Fact>
     Public Sub Category00DestroysEachPatientsRecordsAndRegistry()
-        TestSupport.Exec("cs2002", "UPDATE wj SET wj_lymd = '20100125' WHERE wj_chart = '1500'")
-        For Each t In {({"ich", "ch_chart"}), ({"bsh", "bsh_chart"}), ({"bh", "bh_chart"}), ({"sw", "wj_chart"})}
-            TestSupport.Empty("cs2002", t(0))
-            TestSupport.Exec("cs2002", $"INSERT INTO {t(0)} ({t(1)}) VALUES ('1234'), ('1500')")
+        TestSupport.Exec("cs2002", "UPDATE wj SET wj_lymd = @0 WHERE wj_chart = @1", "20100125", "1500")
+        Dim companions As String()() = {({"ich", "ch_chart"}), ({"bsh", "bsh_chart"}), ({"bh", "bh_chart"}), ({"sw", "wj_chart"})}
+        For Each t In companions
+            TestSupport.Fill("cs2002", t(0), t(1), "1234", "1500")
         Next
-        TestSupport.Exec("cs2002", "INSERT INTO it (it_chart, it_teymd) VALUES ('1234', '20100110'), ('1500', '20100110')")
-        Insert("cs2002", "odr", "or", "1234@20050101", "1234@20100120", "1500@20050101")
-        Insert("cs2002", "ns", "ns", "1234@20100115", "1500@20100115")
+        TestSupport.Fill("cs2002", "it", "it_chart, it_teymd", "1234|20100110", "1500|20100110")
+        TestSupport.Fill("cs2002", "odr", "or_chart, or_ymd", "1234|20050101", "1234|20100120", "1500|20050101")
+        TestSupport.Fill("cs2002", "ns", "ns_chart, ns_ymd", "1234|20100115", "1500|20100115")
         Collect("00")
         Destroy()
         Assert.Equal("00|1|보존기간 경과|홍길동|emr01|" & COMNAME & "|1", Ledger())
         Assert.Equal("1500@20100125", Left("cs2002", "wj", "wj_chart", "wj_lymd"))
-        Assert.Equal("1500@", Left("cs2002", "it", "it_chart") & Left("cs2002", "sw", "wj_chart").Replace("1500@", ""))
+        Assert.Equal("1500@", Left("cs2002", "it", "it_chart"))
+        For Each t In companions
+            Assert.Equal("1500@", Left("cs2002", t(0), t(1)))
+        Next
         Assert.Equal("1234@20100120,1500@20050101", Left("cs2002", "odr", "or_chart", "or_ymd"))
         Assert.Equal("1500@20100115", Left("cs2002", "ns", "ns_chart", "ns_ymd"))
     End Sub
 
     <Fact>
     Public Sub Category01DestroysClinicMonthTablesAndTheRest()
-        Insert("jinryo001", "jr201001", "jr", "1234@20100111", "1234@20100119", "1234@20100125", "1500@20100105")
-        Insert("jinryo001", "ji201001", "jy", "1234@20100115", "1500@20100115")
-        TestSupport.Empty("jinryo001", "jn201001")
-        TestSupport.Exec("jinryo001", "INSERT INTO jn201001 (jn_chart) VALUES ('1234'), ('1500')")
-        Insert("cs2002", "consult", "con", "1234@20100115", "1234@20100125")
-        Insert("cs2002", "d00002000", "dd", "1234@20100115", "1234@20100109")
+        TestSupport.Fill("jinryo001", "jr201001", "jr_chart, jr_ymd", "1234|20100111", "1234|20100119", "1234|20100125", "1500|20100105")
+        TestSupport.Fill("jinryo001", "ji201001", "jy_chart, jy_ymd", "1234|20100115", "1500|20100115")
+        TestSupport.Fill("jinryo001", "jn201001", "jn_chart", "1234", "1500")
+        TestSupport.Fill("cs2002", "consult", "con_chart, con_ymd", "1234|20100115", "1234|20100125")
+        TestSupport.Fill("cs2002", "d00002000", "dd_chart, dd_ymd", "1234|20100115", "1234|20100109")
         TestSupport.Empty("mis002", "jr201001")
         TestSupport.Empty("cs2002", "progressnote", "odr", "hd00002000")
-        Insert("cs2002", "sn2010", "sn", "1234@20100115", "1234@20100301")
+        TestSupport.Fill("cs2002", "sn2010", "sn_chart, sn_ymd", "1234|20100115", "1234|20100301")
         TestSupport.Empty("cs2002", "st2010")
         TestSupport.Exec("cs2002", "INSERT INTO st2010 (st_snauto) SELECT sn_auto FROM sn2010")
         Assert.Equal(4, Collect("01").Count)
@@ -76,13 +71,12 @@ Partial Public Class RegistrationTests
     <Fact>
     Public Sub Category02DestroysSupportRoomRecords()
         For Each t As String In {"gd01", "hgd01", "gd02", "hgd03", "gd04", "hgd02", "gd05", "gd09"}
-            Insert("cs2002", t, "gd", "1234@20100115", "1234@20100121")
+            TestSupport.Fill("cs2002", t, "gd_chart, gd_ymd", "1234|20100115", "1234|20100121")
         Next
-        Insert("cs2002", "gd03", "gd", "1234@20100115", "1500@20100116", "1500@20100121")
-        Insert("cs2002", "ch201001", "ch", "1500@20100115", "1500@20100125")
-        Insert("cs2002", "fd", "fd", "1500@20100115", "1500@20100125")
-        TestSupport.Empty("cs2002", "la201001")
-        TestSupport.Exec("cs2002", "INSERT INTO la201001 (la_key) VALUES ('LA001000015000000001201001150'), ('LA001000015000000001201001250')")
+        TestSupport.Fill("cs2002", "gd03", "gd_chart, gd_ymd", "1234|20100115", "1500|20100116", "1500|20100121")
+        TestSupport.Fill("cs2002", "ch201001", "ch_chart, ch_ymd", "1500|20100115", "1500|20100125")
+        TestSupport.Fill("cs2002", "fd", "fd_chart, fd_ymd", "1500|20100115", "1500|20100125")
+        TestSupport.Fill("cs2002", "la201001", "la_key", "LA001000015000000001201001150", "LA001000015000000001201001250")
         Assert.Equal(10, Collect("02").Count)
         Destroy()
         Assert.Equal("02|10|보존기간 경과|홍길동|emr01|" & COMNAME & "|10", Ledger())
@@ -96,7 +90,7 @@ Partial Public Class RegistrationTests
     <Fact>
     Public Sub Category03DestroysWardRecords()
         For Each t In WardTables
-            Insert("cs2002", t(0), t(1), "1234@20100115", "1234@20100121", "1500@20100109")
+            TestSupport.Fill("cs2002", t(0), t(1) & "_chart, " & t(1) & "_ymd", "1234|20100115", "1234|20100121", "1500|20100109")
         Next
         Assert.Equal(14, Collect("03").Count)
         Destroy()
@@ -108,8 +102,8 @@ Partial Public Class RegistrationTests
 
     <Fact>
     Public Sub Category04DestroysCertificatesAndTheirAttributes()
-        TestSupport.Empty("cs2002", "certificatelist", "certificatelistattr")
-        TestSupport.Exec("cs2002", "INSERT INTO certificatelist (cl_chart, cl_dc, cl_form, cl_balhang) VALUES ('1234', '0', '0101', '20100111'), ('1234', '1', '0102', '20100112'), ('1234', '0', '0101', '20100125')")
+        TestSupport.Fill("cs2002", "certificatelist", "cl_chart, cl_dc, cl_form, cl_balhang", "1234|0|0101|20100111", "1234|1|0102|20100112", "1234|0|0101|20100125")
+        TestSupport.Empty("cs2002", "certificatelistattr")
         TestSupport.Exec("cs2002", "INSERT INTO certificatelistattr (cla_clauto) SELECT cl_auto FROM certificatelist")
         Collect("04")
         Destroy()
@@ -126,12 +120,10 @@ Partial Public Class RegistrationTests
 
     <Fact>
     Public Sub Category10DestroysClaimMonthTables()
-        TestSupport.Empty("gdisk001", "gi001201001")
         TestSupport.Empty("setup38_002", "gi002201001")
-        TestSupport.Exec("gdisk001", "INSERT INTO gi001201001 (gi_chart, gi_weibgu, gi_inymd) VALUES ('1234', '2', '20100112')")
+        TestSupport.Fill("gdisk001", "gi001201001", "gi_chart, gi_weibgu, gi_inymd", "1234|2|20100112")
         For Each t As String In {"gc", "gs", "gn", "ge", "gt", "gy"}
-            TestSupport.Empty("gdisk001", t & "001201001")
-            TestSupport.Exec("gdisk001", $"INSERT INTO {t}001201001 ({t}_chart) VALUES ('1234'), ('9999')")
+            TestSupport.Fill("gdisk001", t & "001201001", t & "_chart", "1234", "9999")
         Next
         Collect("10")
         Destroy()

@@ -9,11 +9,8 @@ Public Class LedgerTests
 
     Public Sub New()
         TestSupport.SignIn()
-        TestSupport.Empty("cs2002", "emrdeslist")
-        For Each r In {({"20190430", "01", 5}), ({"20190531", "03", 1234}), ({"20190501", "03", 2}), ({"20190501", "01", 7}), ({"20190601", "02", 9})}
-            TestSupport.Exec("cs2002", "INSERT INTO emrdeslist (edl_ymd, edl_gubun, edl_symd, edl_eymd, edl_gubunname, edl_count, edl_reason, edl_operator, edl_username, edl_desdate, edl_computer) " &
-                             "VALUES (@0, @1, '20080101', '20081231', '진료기록(10년)', @2, '보존기간 경과', '홍길동', 'emr01', '20190515105519', 'PC1')", r(0), r(1), r(2))
-        Next
+        TestSupport.Fill("cs2002", "emrdeslist", "edl_ymd, edl_gubun, edl_count, edl_symd, edl_eymd, edl_gubunname, edl_reason, edl_operator, edl_username, edl_desdate, edl_computer",
+                         {"20190430|01|5", "20190531|03|1234", "20190501|03|2", "20190501|01|7", "20190601|02|9"}.Select(Function(r) r & "|20080101|20081231|진료기록(10년)|보존기간 경과|홍길동|emr01|20190515105519|PC1").ToArray())
         frm.firstSetting()
         frm.Show()
     End Sub
@@ -96,8 +93,8 @@ Public Class LedgerTests
     <Fact>
     Public Sub ExcelIsRefusedWithoutPrintPermission()
         Search(#5/1/2019#, #5/31/2019#)
-        TestSupport.Exec("cs2002", "REPLACE INTO member (user_id, user_name) VALUES ('noprint', '김출력')")
-        TestSupport.Exec("cs2002", "REPLACE INTO userauth (ua_id, ua_program, ua_index) VALUES ('noprint', @0, '111110')", PROGRAM)
+        TestSupport.Exec("cs2002", "REPLACE INTO member (user_id, user_name) VALUES (@0, @1)", "noprint", "김출력")
+        TestSupport.Exec("cs2002", "REPLACE INTO userauth (ua_id, ua_program, ua_index) VALUES (@0, @1, @2)", "noprint", PROGRAM, "111110")
         TestSupport.SignIn("noprint")
         Assert.False(TestSupport.WithDialog(Sub(dlg) dlg.Close(), Sub() frm.cmdExcel.PerformClick()))
         Assert.StartsWith("김출력님은 '인쇄'권한이 없습니다.!!", TestSupport.Messages.Last())

@@ -10,10 +10,8 @@ Partial Public Class RegistrationTests
 
     Public Sub New()
         TestSupport.SignIn()
-        TestSupport.Empty("cs2002", "wj", "it", "emrdeslist", "emrdessublist")
-        For Each p In {({"1234", "김환자", "M", "19500101"}), ({"1500", "이환자", "F", "19601231"})}
-            TestSupport.Exec("cs2002", "INSERT INTO wj (wj_chart, wj_suname, wj_sex, wj_birthday, wj_fymd, wj_lymd) VALUES (@0, @1, @2, @3, '20000101', '20100115')", p(0), p(1), p(2), p(3))
-        Next
+        TestSupport.Empty("cs2002", "it", "emrdeslist", "emrdessublist")
+        TestSupport.Fill("cs2002", "wj", "wj_chart, wj_suname, wj_sex, wj_birthday, wj_fymd, wj_lymd", "1234|김환자|M|19500101|20000101|20100115", "1500|이환자|F|19601231|20000101|20100115")
         frm.firstSetting()
         frm.Show()
     End Sub
@@ -43,7 +41,7 @@ Partial Public Class RegistrationTests
 
     <Fact>
     Public Sub Category00ListsTheRegistryByLastVisit()
-        TestSupport.Exec("cs2002", "UPDATE wj SET wj_lymd = '20100125' WHERE wj_chart = '1500'")
+        TestSupport.Exec("cs2002", "UPDATE wj SET wj_lymd = @0 WHERE wj_chart = @1", "20100125", "1500")
         frm.cmbGubun.SelectedIndex = 0
         Assert.Equal("기준일자", frm.lblKigan.Text)
         Assert.False(frm.dtpEymd.Visible)
@@ -56,16 +54,11 @@ Partial Public Class RegistrationTests
 
     <Fact>
     Public Sub Category01ListsClinicProgressOrderConsultHistoryAndReceipts()
-        TestSupport.Empty("jinryo001", "jr201001")
-        TestSupport.Empty("mis002", "jr201001")
-        TestSupport.Empty("cs2002", "progressnote", "odr", "consult", "d00002000", "hd00002000", "sn2010")
-        For Each ymd As String In {"20100111", "20100119", "20100125"}
-            TestSupport.Exec("jinryo001", "INSERT INTO jr201001 (jr_chart, jr_ymd) VALUES ('1234', @0)", ymd)
-        Next
-        TestSupport.Exec("mis002", "INSERT INTO jr201001 (jr_chart, jr_ymd) VALUES ('1500', '20100112'), ('1500', '20100105')")
-        TestSupport.Exec("cs2002", "INSERT INTO progressnote (prog_chart, prog_gubun, prog_ymd) VALUES ('1234', 'A', '20100115'), ('1234', 'B', '20100115'), ('1234', 'B', '20100116'), ('1234', 'A', '20100121')")
+        TestSupport.Fill("jinryo001", "jr201001", "jr_chart, jr_ymd", "1234|20100111", "1234|20100119", "1234|20100125")
+        TestSupport.Fill("mis002", "jr201001", "jr_chart, jr_ymd", "1500|20100112", "1500|20100105")
+        TestSupport.Fill("cs2002", "progressnote", "prog_chart, prog_gubun, prog_ymd", "1234|A|20100115", "1234|B|20100115", "1234|B|20100116", "1234|A|20100121")
         For Each t In {({"odr", "or"}), ({"consult", "con"}), ({"d00002000", "dd"}), ({"hd00002000", "dd"}), ({"sn2010", "sn"})}
-            TestSupport.Exec("cs2002", $"INSERT INTO {t(0)} ({t(1)}_chart, {t(1)}_ymd) VALUES ('1234', '20100115'), ('1234', '20100109')")
+            TestSupport.Fill("cs2002", t(0), t(1) & "_chart, " & t(1) & "_ymd", "1234|20100115", "1234|20100109")
         Next
 
         Assert.Equal({"1234 01 진료기록 2", "1234 02 경과기록 1", "1234 03 의사지시기록 2", "1234 04 PRN 1", "1234 05 협진기록 1",
@@ -77,8 +70,7 @@ Partial Public Class RegistrationTests
     Public Sub Category02ListsTheSupportRoomTables()
         Dim tables As String() = {"gd01", "hgd01", "gd02", "gd03", "hgd03", "gd04", "hgd02", "gd05", "gd09"}
         For Each t As String In tables
-            TestSupport.Empty("cs2002", t)
-            TestSupport.Exec("cs2002", $"INSERT INTO {t} (gd_chart, gd_ymd) VALUES ('1234', '20100115'), ('1500', '20100121')")
+            TestSupport.Fill("cs2002", t, "gd_chart, gd_ymd", "1234|20100115", "1500|20100121")
         Next
         Assert.Equal({"1234 10 약국처리기록 1", "1234 16 탕제실기록 1", "1234 20 주사실처리기록 1", "1234 30 검사실처리기록 1", "1234 36 한방검사실처리기록 1",
                       "1234 40 물리치료실처리기록 1", "1234 46 한방물리치료실처리기록 1", "1234 50 방사선실처리기록 1", "1234 90 방사선판독기록 1"}, Kinds(Collect("02")))
@@ -87,8 +79,7 @@ Partial Public Class RegistrationTests
     <Fact>
     Public Sub Category03ListsTheWardTables()
         For Each t In WardTables
-            TestSupport.Empty("cs2002", t(0))
-            TestSupport.Exec("cs2002", $"INSERT INTO {t(0)} ({t(1)}_chart, {t(1)}_ymd) VALUES ('1500', '20100110'), ('1500', '20100120'), ('1234', '20100109')")
+            TestSupport.Fill("cs2002", t(0), t(1) & "_chart, " & t(1) & "_ymd", "1500|20100110", "1500|20100120", "1234|20100109")
         Next
         Assert.Equal({"1500 01 간호기록 2", "1500 02 투약주사기록 2", "1500 03 바이탈사인지 2", "1500 04 간호처치기록 2", "1500 05 임상관찰기록 2", "1500 06 I/O Sheet 2",
                       "1500 21 입퇴원간호기록 2", "1500 22 입퇴원기록지 2", "1500 23 간원서 2", "1500 24 간호력(정신과) 2", "1500 31 한방투약기록 2",
@@ -100,8 +91,7 @@ Partial Public Class RegistrationTests
 
     <Fact>
     Public Sub Category04ListsCertificatesByFormWithDcInRed()
-        TestSupport.Empty("cs2002", "certificatelist")
-        TestSupport.Exec("cs2002", "INSERT INTO certificatelist (cl_chart, cl_dc, cl_form, cl_balhang) VALUES ('1234', '0', '0101', '20100111'), ('1234', '0', '0101', '20100112'), ('1234', '1', '0101', '20100113'), ('1234', '0', '0201', '20100125')")
+        TestSupport.Fill("cs2002", "certificatelist", "cl_chart, cl_dc, cl_form, cl_balhang", "1234|0|0101|20100111", "1234|0|0101|20100112", "1234|1|0101|20100113", "1234|0|0201|20100125")
         Assert.Equal({"1234 0101 일반진단서 2", "1234 0101 일반진단서 (DC)  1"}, Kinds(Collect("04")))
         Assert.Equal(Color.Red, frm.sprList.Sheets(0).Cells(1, 5).ForeColor)
         Assert.Equal(Color.Black, frm.sprList.Sheets(0).Cells(0, 5).ForeColor)
@@ -109,10 +99,8 @@ Partial Public Class RegistrationTests
 
     <Fact>
     Public Sub Category10ListsTheClaimMonthTables()
-        TestSupport.Empty("gdisk001", "gi001201001")
-        TestSupport.Empty("setup38_002", "gi002201001")
-        TestSupport.Exec("gdisk001", "INSERT INTO gi001201001 (gi_chart, gi_weibgu, gi_inymd, gi_chymd, gi_teymd) VALUES ('1234', '1', '', '20100105', '20100118'), ('1500', '2', '20100112', '', '')")
-        TestSupport.Exec("setup38_002", "INSERT INTO gi002201001 (gi_chart, gi_weibgu, gi_inymd) VALUES ('1500', '2', '20100114')")
+        TestSupport.Fill("gdisk001", "gi001201001", "gi_chart, gi_weibgu, gi_inymd, gi_chymd, gi_teymd", "1234|1||20100105|20100118", "1500|2|20100112||")
+        TestSupport.Fill("setup38_002", "gi002201001", "gi_chart, gi_weibgu, gi_inymd", "1500|2|20100114")
         Dim shown As List(Of String) = Collect("10")
         Assert.Equal({"1234 01 청구명세서 1", "1500 01 청구명세서 1", "1500 01 청구명세서 1"}, Kinds(shown))
         Assert.EndsWith("|2010-01-05|2010-01-18|1", shown(0))
@@ -126,7 +114,7 @@ Partial Public Class RegistrationTests
         Collect("04", #1/20/2010#, #1/10/2010#)
         Assert.Equal("시작일자가 종료일자보다 큽니다.", TestSupport.Messages.Last())
 
-        TestSupport.Exec("cs2002", "INSERT INTO certificatelist (cl_chart, cl_dc, cl_form, cl_balhang) VALUES ('1234', '0', '0101', @0)", Format(Date.Today, "yyyyMMdd"))
+        TestSupport.Fill("cs2002", "certificatelist", "cl_chart, cl_dc, cl_form, cl_balhang", "1234|0|0101|" & Format(Date.Today, "yyyyMMdd"))
         Dim question As String = ""
         Assert.True(TestSupport.WithDialog(Sub(dlg)
                                                question = dlg.Text & " " & String.Join(" ", dlg.Controls.OfType(Of Button).Select(Function(b) b.Text))
@@ -147,7 +135,7 @@ Partial Public Class RegistrationTests
         Assert.Empty(frm.cmbReason.Items)
 
         For Each reason As String In {"보존기간 경과", "환자 요청", "보존기간 경과", ""}
-            TestSupport.Exec("cs2002", "INSERT INTO emrdeslist (edl_ymd, edl_reason) VALUES ('20190101', @0)", reason)
+            TestSupport.Exec("cs2002", "INSERT INTO emrdeslist (edl_ymd, edl_reason) VALUES (@0, @1)", "20190101", reason)
         Next
         frm.cmbReason.DroppedDown = False
         frm.cmbReason.DroppedDown = True

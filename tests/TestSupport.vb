@@ -58,6 +58,15 @@ Public Class TestSupport
         Next
     End Sub
 
+    ''' <summary>Empties the table, then inserts the rows, each row's values split by "|".</summary>
+    Public Shared Sub Fill(ByVal db As String, ByVal table As String, ByVal columns As String, ParamArray rows() As String)
+        Empty(db, table)
+        For Each r As String In rows
+            Dim values() As String = r.Split("|"c)
+            Exec(db, $"INSERT INTO {table} ({columns}) VALUES ({String.Join(", ", values.Select(Function(v, i) "@" & i))})", values)
+        Next
+    End Sub
+
     Public Shared Sub CloseForms()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()
