@@ -250,20 +250,6 @@ Namespace FarPoint.Win.Spread
         End Property
     End Class
 
-    Public Class CellCollection
-        Private ReadOnly _grid As DataGridView
-
-        Friend Sub New(ByVal grid As DataGridView)
-            _grid = grid
-        End Sub
-
-        Default Public ReadOnly Property Item(ByVal row As Integer, ByVal column As Integer) As Cell
-            Get
-                Return New Cell(_grid.Rows(row).Cells(column))
-            End Get
-        End Property
-    End Class
-
     ''' <summary>Column header cells: their value is the column's label.</summary>
     Public Class HeaderCellCollection
         Private ReadOnly _grid As DataGridView
@@ -352,7 +338,12 @@ Namespace FarPoint.Win.Spread
         Public Property PrintInfo As New PrintInfo
         Public ReadOnly Property Columns As New ColumnCollection(Grid)
         Public ReadOnly Property Rows As New RowCollection(Grid)
-        Public ReadOnly Property Cells As New CellCollection(Grid)
+
+        Public ReadOnly Property Cells(ByVal row As Integer, ByVal column As Integer) As Cell
+            Get
+                Return New Cell(Grid.Rows(row).Cells(column))
+            End Get
+        End Property
 
         Public Sub Reset()
             Grid.Rows.Clear()
