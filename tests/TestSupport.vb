@@ -33,13 +33,7 @@ Public Class TestSupport
 
     ''' <summary>Runs a statement in the named database, values given as @0, @1, ...</summary>
     Public Shared Sub Exec(ByVal db As String, ByVal sql As String, ParamArray values() As Object)
-        myCon.ChangeDatabase(db)
-        Using cmd As New MySqlCommand(sql, myCon)
-            For i As Integer = 0 To values.Length - 1
-                cmd.Parameters.AddWithValue("@" & i, values(i))
-            Next
-            cmd.ExecuteNonQuery()
-        End Using
+        Scalar(db, sql, values)
     End Sub
 
     Public Shared Function Scalar(ByVal db As String, ByVal sql As String, ParamArray values() As Object) As Object
