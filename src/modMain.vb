@@ -40,6 +40,5 @@ Module modMain
         gDatabaseName = WSREC.DBDir
         myCon = New MySqlConnection(cfg.ConnectionStrings.ConnectionStrings("his").ConnectionString)
         myCon.Open()
-        myCon.ChangeDatabase(WSREC.DBDir)
     End Sub
 End Module
