@@ -160,6 +160,12 @@ Public Class frmEMRDestruction
 
         titleVal = "의무기록파기대장"
 
+        ' Printing needs the same print right as the Excel export, for both 출력 and 설정.
+        If Trim(CurrentUser.aPrint) <> "1" Then
+            Msg(CurrentUser.Name & "님은 '인쇄'권한이 없습니다.!!" & vbCrLf & vbCrLf & "권한관리자에게 문의하세요.!!", MessageBoxButtons.OK, 1, "")
+            Exit Sub
+        End If
+
         If sprList.Sheets(0).RowCount < 1 Then
             Msg("출력할 자료가 없습니다!!", MessageBoxButtons.OK, 1, "")
             Exit Sub

@@ -91,13 +91,20 @@ Public Class LedgerTests
     End Sub
 
     <Fact>
-    Public Sub ExcelIsRefusedWithoutPrintPermission()
+    Public Sub ExcelAndPrintAreRefusedWithoutPrintPermission()
         Search(#5/1/2019#, #5/31/2019#)
         TestSupport.Exec("cs2002", "REPLACE INTO member (user_id, user_name) VALUES (@0, @1)", "noprint", "김출력")
         TestSupport.Exec("cs2002", "REPLACE INTO userauth (ua_id, ua_program, ua_index) VALUES (@0, @1, @2)", "noprint", PROGRAM, "111110")
         TestSupport.SignIn("noprint")
         Assert.False(TestSupport.WithDialog(Sub(dlg) dlg.Close(), Sub() frm.cmdExcel.PerformClick()))
         Assert.StartsWith("김출력님은 '인쇄'권한이 없습니다.!!", TestSupport.Messages.Last())
+
+        Dim before As Integer = TestSupport.PrintCount()
+        TestSupport.Messages.Clear()
+        frm.cmdPrint.PerformClick()
+        TestSupport.WithDialog(Sub(dlg) dlg.DialogResult = DialogResult.OK, Sub() frm.cmdSetting.PerformClick())
+        Assert.Equal(2, TestSupport.Messages.Where(Function(m) m.StartsWith("김출력님은 '인쇄'권한이 없습니다.!!")).Count())
+        Assert.Equal(before, TestSupport.PrintCount())
     End Sub
 
     <Fact>
