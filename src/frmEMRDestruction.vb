@@ -188,6 +188,8 @@ Public Class frmEMRDestruction
 
             '-- 위 오른쪽--
             .Header = tempVal
+            ' The printer chosen in 설정 is used from then on.
+            If PrintSetting IsNot Nothing Then .Printer = PrintSetting.PrinterName
 
             .Margin.Left = 10         ' 왼쪽 여백 조절
             .Margin.Right = 10        ' 오른쪽 여백 조절
@@ -249,6 +251,8 @@ Public Class frmEMRDestruction
             Exit Sub
 
         Else
+            ' The choice is kept for the next 설정 and every later print.
+            PrintSetting = printDal.PrinterSettings
             ' printToPaper checks the row count and asks for confirmation again.
             printToPaper()
         End If

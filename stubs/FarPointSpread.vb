@@ -115,6 +115,8 @@ Namespace FarPoint.Win.Spread
         Public Property UseSmartPrint As Boolean
         Public Property ShowColumnHeader As PrintHeader
         Public Property ShowRowHeader As PrintHeader
+        ''' <summary>The printer's name; the stand-in prints to a file whatever it names.</summary>
+        Public Property Printer As String = ""
     End Class
 
     Public Class Column

@@ -70,9 +70,23 @@ Public Class LedgerTests
 
         Search(#5/1/2019#, #5/31/2019#)
         Dim before As Integer = TestSupport.PrintCount()
-        Assert.True(TestSupport.WithDialog(Sub(dlg) dlg.DialogResult = DialogResult.OK, Sub() frm.cmdSetting.PerformClick()))
+        Assert.True(TestSupport.WithDialog(Sub(dlg)
+                                               Copies(dlg).Value = 3
+                                               dlg.Controls.OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick()
+                                           End Sub, Sub() frm.cmdSetting.PerformClick()))
         Assert.Equal(before + 1, TestSupport.PrintCount())
+
+        Dim shown As Decimal
+        Assert.True(TestSupport.WithDialog(Sub(dlg)
+                                               shown = Copies(dlg).Value
+                                               dlg.DialogResult = DialogResult.Cancel
+                                           End Sub, Sub() frm.cmdSetting.PerformClick()))
+        Assert.Equal(3D, shown)
     End Sub
+
+    Private Shared Function Copies(ByVal printDialog As Form) As NumericUpDown
+        Return printDialog.Controls.OfType(Of GroupBox).SelectMany(Function(g) g.Controls.OfType(Of NumericUpDown)).Single()
+    End Function
 
     <Fact>
     Public Sub ExcelSavesTheGridAsShown()
