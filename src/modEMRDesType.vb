@@ -67,7 +67,7 @@ Module modEMRDesType
         SqlText = MySqlHelper.EscapeString(value & "")
     End Function
 
-    Public Sub edlRecordClear(ByVal edlR As emrDesListRecord)
+    Public Sub edlRecordClear(ByRef edlR As emrDesListRecord)
         edlR.Auto = 0
         edlR.Ymd = ""
         edlR.Gubun = ""
@@ -87,7 +87,7 @@ Module modEMRDesType
         edlR.Etc5 = ""
     End Sub
 
-    Public Sub edslRecordClear(ByVal edslR As emrDesSubListRecord)
+    Public Sub edslRecordClear(ByRef edslR As emrDesSubListRecord)
         edslR.Auto = 0
         edslR.edlAuto = 0
         edslR.Chart = ""

@@ -107,6 +107,16 @@ Partial Public Class RegistrationTests
     End Sub
 
     <Fact>
+    Public Sub ClearingARecordResetsTheCallersRecord()
+        Dim listRecord As New emrDesListRecord With {.Auto = 7, .Gubun = "01", .Count = 3}
+        Dim subRecord As New emrDesSubListRecord With {.Auto = 7, .Chart = "1234", .Count = 3}
+        edlRecordClear(listRecord)
+        edslRecordClear(subRecord)
+        Assert.Equal("0||0", $"{listRecord.Auto}|{listRecord.Gubun}|{listRecord.Count}")
+        Assert.Equal("0||0", $"{subRecord.Auto}|{subRecord.Chart}|{subRecord.Count}")
+    End Sub
+
+    <Fact>
     Public Sub ChecksStopTheSearch()
         frm.cmdSeek.PerformClick()
         Assert.Equal("파기 구분을 선택하세요.!!", TestSupport.Messages.Last())
