@@ -264,10 +264,10 @@ Partial Public Class frmEMRDesInput
 
                 If TableExist(myCon, "", dbName, jiTbl, False) = True Then
                     Sql = " DELETE FROM " & jiTbl & " "
-                    Sql = Sql & " WHERE jy_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND jy_ymd <= '" & EscapeSql(Eymd) & "' "
+                    Sql = Sql & " WHERE ji_ymd >= '" & EscapeSql(Symd) & "' "
+                    Sql = Sql & " AND ji_ymd <= '" & EscapeSql(Eymd) & "' "
                     If Trim(Chart) <> "" Then
-                        Sql = Sql & " AND jy_chart = '" & EscapeSql(Chart) & "' "
+                        Sql = Sql & " AND ji_chart = '" & EscapeSql(Chart) & "' "
                     End If
                     My_EXECUTE(myCon, Sql, dbName)
                 End If

@@ -47,7 +47,7 @@ Partial Public Class RegistrationTests
     <Fact>
     Public Sub Category01DestroysClinicMonthTablesAndTheRest()
         TestSupport.Fill("jinryo001", "jr201001", "jr_chart, jr_ymd", "1234|20100111", "1234|20100119", "1234|20100125", "1500|20100105")
-        TestSupport.Fill("jinryo001", "ji201001", "jy_chart, jy_ymd", "1234|20100115", "1500|20100115")
+        TestSupport.Fill("jinryo001", "ji201001", "ji_chart, ji_ymd", "1234|20100115", "1500|20100115")
         TestSupport.Fill("jinryo001", "jn201001", "jn_chart", "1234", "1500")
         TestSupport.Fill("cs2002", "consult", "con_chart, con_ymd", "1234|20100115", "1234|20100125")
         TestSupport.Fill("cs2002", "d00002000", "dd_chart, dd_ymd", "1234|20100115", "1234|20100109")
@@ -60,7 +60,7 @@ Partial Public Class RegistrationTests
         Destroy()
         Assert.Equal("01|5|보존기간 경과|홍길동|emr01|" & COMNAME & "|4", Ledger())
         Assert.Equal("1234@20100125,1500@20100105", Left("jinryo001", "jr201001", "jr_chart", "jr_ymd"))
-        Assert.Equal("1500@20100115", Left("jinryo001", "ji201001", "jy_chart", "jy_ymd"))
+        Assert.Equal("1500@20100115", Left("jinryo001", "ji201001", "ji_chart", "ji_ymd"))
         Assert.Equal("1500@", Left("jinryo001", "jn201001", "jn_chart"))
         Assert.Equal("1234@20100125", Left("cs2002", "consult", "con_chart", "con_ymd"))
         Assert.Equal("1234@20100109", Left("cs2002", "d00002000", "dd_chart", "dd_ymd"))
