@@ -35,7 +35,7 @@ Partial Public Class frmEMRDesInput
 
                 Case "30"
                     If TableExist(myCon, "", WSREC.DBDir, "gd03", False) Then
-                        If gdDestruction("gd03", Symd, Eymd, "") = True Then result = True
+                        If gdDestruction("gd03", Symd, Eymd, Chart) = True Then result = True
                     End If
                 Case "36"
                     If TableExist(myCon, "", WSREC.DBDir, "hgd03", False) Then
@@ -62,7 +62,7 @@ Partial Public Class frmEMRDesInput
 
         ' This runs on every call, whatever kinds are listed. It can set the result to True even
         ' when no kind matched.
-        If jiwonDestruction(Symd, Eymd, WSREC.DBDir) = True Then result = True
+        If jiwonDestruction(Symd, Eymd, WSREC.DBDir, Chart) = True Then result = True
 
         Return result
     End Function

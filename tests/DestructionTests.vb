@@ -73,18 +73,19 @@ Partial Public Class RegistrationTests
         For Each t As String In {"gd01", "hgd01", "gd02", "hgd03", "gd04", "hgd02", "gd05", "gd09"}
             TestSupport.Fill("cs2002", t, "gd_chart, gd_ymd", "1234|20100115", "1234|20100121")
         Next
-        TestSupport.Fill("cs2002", "gd03", "gd_chart, gd_ymd", "1234|20100115", "1500|20100116", "1500|20100121")
-        TestSupport.Fill("cs2002", "ch201001", "ch_chart, ch_ymd", "1500|20100115", "1500|20100125")
-        TestSupport.Fill("cs2002", "fd", "fd_chart, fd_ymd", "1500|20100115", "1500|20100125")
-        TestSupport.Fill("cs2002", "la201001", "la_key", "LA001000015000000001201001150", "LA001000015000000001201001250")
+        TestSupport.Fill("cs2002", "gd03", "gd_chart, gd_ymd", "1234|20100115", "00001500|20100116", "00001500|20100121", "7777|20100115")
+        TestSupport.Fill("cs2002", "ch201001", "ch_chart, ch_ymd", "00001500|20100115", "00001500|20100125", "7777|20100115")
+        TestSupport.Fill("cs2002", "fd", "fd_chart, fd_ymd", "00001500|20100115", "00001500|20100125", "7777|20100115")
+        TestSupport.Fill("cs2002", "la201001", "la_key", "LA001000015000000001201001150", "LA001000015000000001201001250", "LA001000077770000001201001150")
+        TestSupport.Fill("cs2002", "it", "it_chart, it_teymd", "7777|")
         Assert.Equal(10, Collect("02").Count)
         Destroy()
         Assert.Equal("02|10|보존기간 경과|홍길동|emr01|" & COMNAME & "|10", Ledger())
         Assert.Equal("1234@20100121", Left("cs2002", "gd01", "gd_chart", "gd_ymd"))
-        Assert.Equal("1500@20100121", Left("cs2002", "gd03", "gd_chart", "gd_ymd"))
-        Assert.Equal("1500@20100125", Left("cs2002", "ch201001", "ch_chart", "ch_ymd"))
-        Assert.Equal("1500@20100125", Left("cs2002", "fd", "fd_chart", "fd_ymd"))
-        Assert.Equal("LA001000015000000001201001250@", Left("cs2002", "la201001", "la_key"))
+        Assert.Equal("00001500@20100121,7777@20100115", Left("cs2002", "gd03", "gd_chart", "gd_ymd"))
+        Assert.Equal("00001500@20100125,7777@20100115", Left("cs2002", "ch201001", "ch_chart", "ch_ymd"))
+        Assert.Equal("00001500@20100125,7777@20100115", Left("cs2002", "fd", "fd_chart", "fd_ymd"))
+        Assert.Equal("LA001000015000000001201001250@,LA001000077770000001201001150@", Left("cs2002", "la201001", "la_key"))
     End Sub
 
     <Fact>
