@@ -46,7 +46,7 @@ Partial Public Class frmEMRDesInput
             edslRecordClear(edslR)
             edslR.Auto = 0
             edslR.edlAuto = edlR.Auto
-            edslR.Chart = Trim(myRow("sn_chart"))
+            edslR.Chart = Trim(myRow("sn_chart") & "")
             edslR.Gubun = edlR.Gubun
             edslR.Kind = Kind
             edslR.Symd = Trim(myRow("sn_symd") & "")
@@ -67,10 +67,13 @@ Partial Public Class frmEMRDesInput
             edslR.SSymd = edlR.Symd
             edslR.SEymd = edlR.Eymd
 
-            ' Every row is inserted here whatever its chart value. The other two builders skip
-            ' blank charts.
-            If edslTableInsert(myCon, "emrdessublist" & COMNAME, edslR, "test") = True Then
-                sRet = True
+            ' A blank or null chart cannot be matched to a patient, and destroying it would
+            ' clear every patient in the range, so no row is written for it, as in the other
+            ' two builders.
+            If Trim(edslR.Chart) <> "" Then
+                If edslTableInsert(myCon, "emrdessublist" & COMNAME, edslR, "test") = True Then
+                    sRet = True
+                End If
             End If
 
             ' "/" is floating-point division, and the result is rounded when stored. For example,

@@ -60,6 +60,7 @@ Partial Public Class RegistrationTests
         For Each t In {({"odr", "or"}), ({"consult", "con"}), ({"d00002000", "dd"}), ({"hd00002000", "dd"}), ({"sn2010", "sn"})}
             TestSupport.Fill("cs2002", t(0), t(1) & "_chart, " & t(1) & "_ymd", "1234|20100115", "1234|20100109")
         Next
+        TestSupport.Exec("cs2002", "INSERT INTO sn2010 (sn_ymd) VALUES (@0)", "20100116")
 
         Assert.Equal({"1234 01 진료기록 2", "1234 02 경과기록 1", "1234 03 의사지시기록 2", "1234 04 PRN 1", "1234 05 협진기록 1",
                       "1234 06 과거내역 1", "1234 07 수납내역 1", "1234 16 한방과거내역 1", "1500 11 한방진료기록 1"}, Kinds(Collect("01")))
