@@ -58,10 +58,10 @@ Partial Public Class frmEMRDesInput
         Dim Symd As String = Strings.Left(edlR.Symd, 6) & "01"
         Dim Eymd As String = Strings.Left(edlR.Eymd, 6) & NalsuGaesan2(Strings.Left(edlR.Eymd, 4), Mid(edlR.Eymd, 5, 2))
 
-        ' When gi_weibgu is '1', the range comes from gi_chymd to gi_teymd; otherwise both ends
-        ' come from gi_inymd.
-        SQL = " SELECT gi_chart, COUNT(*) AS gi_count, IF ( gi_weibgu = '1', MIN(gi_chymd), MIN(gi_inymd) ) AS gi_symd, "
-        SQL &= " IF ( gi_weibgu = '1', MAX(gi_teymd), MAX(gi_inymd) ) AS gi_eymd "
+        ' Each row gives gi_chymd to gi_teymd when its gi_weibgu is '1', else gi_inymd for both
+        ' ends; the chart's range runs from the least of those to the greatest.
+        SQL = " SELECT gi_chart, COUNT(*) AS gi_count, MIN( IF ( gi_weibgu = '1', gi_chymd, gi_inymd ) ) AS gi_symd, "
+        SQL &= " MAX( IF ( gi_weibgu = '1', gi_teymd, gi_inymd ) ) AS gi_eymd "
         SQL &= " FROM " & giTbl & " "
         SQL &= " GROUP BY gi_chart "
 

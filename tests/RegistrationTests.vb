@@ -100,11 +100,11 @@ Partial Public Class RegistrationTests
 
     <Fact>
     Public Sub Category10ListsTheClaimMonthTables()
-        TestSupport.Fill("gdisk001", "gi001201001", "gi_chart, gi_weibgu, gi_inymd, gi_chymd, gi_teymd", "1234|1||20100105|20100118", "1500|2|20100112||")
+        TestSupport.Fill("gdisk001", "gi001201001", "gi_chart, gi_weibgu, gi_inymd, gi_chymd, gi_teymd", "1234|1||20100105|20100118", "1234|2|20100120||", "1500|2|20100112||")
         TestSupport.Fill("setup38_002", "gi002201001", "gi_chart, gi_weibgu, gi_inymd", "1500|2|20100114")
         Dim shown As List(Of String) = Collect("10")
-        Assert.Equal({"1234 01 청구명세서 1", "1500 01 청구명세서 1", "1500 01 청구명세서 1"}, Kinds(shown))
-        Assert.EndsWith("|2010-01-05|2010-01-18|1", shown(0))
+        Assert.Equal({"1234 01 청구명세서 2", "1500 01 청구명세서 1", "1500 01 청구명세서 1"}, Kinds(shown))
+        Assert.EndsWith("|2010-01-05|2010-01-20|2", shown(0))
     End Sub
 
     <Fact>
