@@ -7,8 +7,6 @@ Imports pelnodexModCommon.modCommon
 Partial Public Class frmEMRDesInput
     Inherits DevComponents.DotNetBar.OfficeForm
 
-    Friend WithEvents Bar As System.Windows.Forms.ProgressBar
-
     ''' <summary>
     ''' For values placed inside single-quoted SQL literals. Nothing is treated as an empty string.
     ''' </summary>

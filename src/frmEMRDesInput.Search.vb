@@ -10,10 +10,6 @@ Imports MySql.Data.MySqlClient
 Partial Public Class frmEMRDesInput
     Inherits DevComponents.DotNetBar.OfficeForm
 
-    Friend WithEvents dtpEymd As DevComponents.Editors.DateTimeAdv.DateTimeInput
-    Friend WithEvents dtpSymd As DevComponents.Editors.DateTimeAdv.DateTimeInput
-    Friend WithEvents dtpYmd As DevComponents.Editors.DateTimeAdv.DateTimeInput
-
     Private Sub listLoad()
 
         ' The per-computer tables are dropped and recreated before any validation. Even a run that

@@ -47,20 +47,20 @@ Partial Public Class frmEMRDesInput
     Friend WithEvents cmdDestruction As DevComponents.DotNetBar.ButtonX
     Friend WithEvents lblTitle As DevComponents.DotNetBar.LabelX
     Friend WithEvents cszChild As DevComponents.DotNetBar.PanelEx
-    Friend WithEvents endDatePicker As DevComponents.Editors.DateTimeAdv.DateTimeInput
-    Friend WithEvents startDatePicker As DevComponents.Editors.DateTimeAdv.DateTimeInput
+    Friend WithEvents dtpEymd As DevComponents.Editors.DateTimeAdv.DateTimeInput
+    Friend WithEvents dtpSymd As DevComponents.Editors.DateTimeAdv.DateTimeInput
     Friend WithEvents lblKigan As DevComponents.DotNetBar.LabelX
     Friend WithEvents pnlBottom As DevComponents.DotNetBar.PanelEx
     Friend WithEvents proBar As System.Windows.Forms.ProgressBar
     Friend WithEvents cmbReason As DevComponents.DotNetBar.Controls.ComboBoxEx
     Friend WithEvents LabelX3 As DevComponents.DotNetBar.LabelX
-    Friend WithEvents datePicker As DevComponents.Editors.DateTimeAdv.DateTimeInput
+    Friend WithEvents dtpYmd As DevComponents.Editors.DateTimeAdv.DateTimeInput
     Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
     Friend WithEvents cmdSeek As DevComponents.DotNetBar.ButtonX
     Friend WithEvents cmbGubun As DevComponents.DotNetBar.Controls.ComboBoxEx
     Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
     Friend WithEvents pnlBottom2 As DevComponents.DotNetBar.PanelEx
-    Friend WithEvents secondProgressBar As System.Windows.Forms.ProgressBar
+    Friend WithEvents Bar As System.Windows.Forms.ProgressBar
     Friend WithEvents pnlMiddle As DevComponents.DotNetBar.PanelEx
     Friend WithEvents sprList As FarPoint.Win.Spread.FpSpread
     Friend WithEvents sprList_Sheet1 As FarPoint.Win.Spread.SheetView
