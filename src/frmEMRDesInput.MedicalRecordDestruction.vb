@@ -8,13 +8,6 @@ Partial Public Class frmEMRDesInput
     Inherits DevComponents.DotNetBar.OfficeForm
 
     ''' <summary>
-    ''' For values placed inside single-quoted SQL literals. Nothing is treated as an empty string.
-    ''' </summary>
-    Private Shared Function EscapeSql(ByVal value As String) As String
-        Return MySqlHelper.EscapeString(If(value, ""))
-    End Function
-
-    ''' <summary>
     ''' Returns True if at least one selected kind ran. Kinds 02 to 05 count as run as soon as their
     ''' DELETE has been sent, whatever it removed.
     ''' </summary>
@@ -45,12 +38,12 @@ Partial Public Class frmEMRDesInput
                     Sql = Sql & " WHERE prog_gubun = 'A' "
                     ' Both bounds are inclusive text comparisons, so Symd and Eymd must use the
                     ' same digit format as prog_ymd.
-                    Sql = Sql & " AND prog_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND prog_ymd <= '" & EscapeSql(Eymd) & "'"
+                    Sql = Sql & " AND prog_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND prog_ymd <= '" & EscapeSqlValue(Eymd) & "'"
                     ' A blank or all-space Chart adds no chart filter, so the records of every
                     ' patient in the date range are deleted.
                     If Trim(Chart) <> "" Then
-                        Sql = Sql & " AND prog_chart = '" & EscapeSql(Chart) & "' "
+                        Sql = Sql & " AND prog_chart = '" & EscapeSqlValue(Chart) & "' "
                     End If
                     My_EXECUTE(myCon, Sql, WSREC.DBDir)
                     desGubun01Destruction = True
@@ -58,30 +51,30 @@ Partial Public Class frmEMRDesInput
                 Case "03", "13"                 '간호기록
                     Sql = " DELETE FROM progressnote "
                     Sql = Sql & " WHERE prog_gubun = 'B' "
-                    Sql = Sql & " AND prog_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND prog_ymd <= '" & EscapeSql(Eymd) & "' "
+                    Sql = Sql & " AND prog_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND prog_ymd <= '" & EscapeSqlValue(Eymd) & "' "
                     If Trim(Chart) <> "" Then
-                        Sql = Sql & " AND prog_chart = '" & EscapeSql(Chart) & "' "
+                        Sql = Sql & " AND prog_chart = '" & EscapeSqlValue(Chart) & "' "
                     End If
                     My_EXECUTE(myCon, Sql, WSREC.DBDir)
                     desGubun01Destruction = True
 
                 Case "04"                       '처방기록
                     Sql = " DELETE FROM odr "
-                    Sql = Sql & " WHERE or_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND or_ymd <= '" & EscapeSql(Eymd) & "' "
+                    Sql = Sql & " WHERE or_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND or_ymd <= '" & EscapeSqlValue(Eymd) & "' "
                     If Trim(Chart) <> "" Then
-                        Sql = Sql & " AND or_chart = '" & EscapeSql(Chart) & "' "
+                        Sql = Sql & " AND or_chart = '" & EscapeSqlValue(Chart) & "' "
                     End If
                     My_EXECUTE(myCon, Sql, WSREC.DBDir)
                     desGubun01Destruction = True
 
                 Case "05"                       '협진기록
                     Sql = " DELETE FROM consult "
-                    Sql = Sql & " WHERE con_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND con_ymd <= '" & EscapeSql(Eymd) & "' "
+                    Sql = Sql & " WHERE con_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND con_ymd <= '" & EscapeSqlValue(Eymd) & "' "
                     If Trim(Chart) <> "" Then
-                        Sql = Sql & " AND con_chart = '" & EscapeSql(Chart) & "' "
+                        Sql = Sql & " AND con_chart = '" & EscapeSqlValue(Chart) & "' "
                     End If
                     My_EXECUTE(myCon, Sql, WSREC.DBDir)
                     desGubun01Destruction = True
@@ -222,60 +215,60 @@ Partial Public Class frmEMRDesInput
                 ' month's jn table goes, whatever the day range. The same applies to cjn below.
                 If TableExist(myCon, "", dbName, jnTbl, False) = True Then
                     Sql = " DELETE FROM " & jnTbl & " "
-                    If Trim(Chart) <> "" Then Sql = Sql & " WHERE jn_chart = '" & EscapeSql(Chart) & "' "
+                    If Trim(Chart) <> "" Then Sql = Sql & " WHERE jn_chart = '" & EscapeSqlValue(Chart) & "' "
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, jcTbl, False) = True Then
                     Sql = " DELETE FROM " & jcTbl & " "
-                    Sql = Sql & " WHERE jc_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND jc_ymd <= '" & EscapeSql(Eymd) & "' "
-                    If Trim(Chart) <> "" Then Sql = Sql & " AND jc_chart = '" & EscapeSql(Chart) & "' "
+                    Sql = Sql & " WHERE jc_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND jc_ymd <= '" & EscapeSqlValue(Eymd) & "' "
+                    If Trim(Chart) <> "" Then Sql = Sql & " AND jc_chart = '" & EscapeSqlValue(Chart) & "' "
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, jsTbl, False) = True Then
                     Sql = " DELETE FROM " & jsTbl & " "
-                    Sql = Sql & " WHERE js_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND js_ymd <= '" & EscapeSql(Eymd) & "' "
-                    If Trim(Chart) <> "" Then Sql = Sql & " AND js_chart = '" & EscapeSql(Chart) & "' "
+                    Sql = Sql & " WHERE js_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND js_ymd <= '" & EscapeSqlValue(Eymd) & "' "
+                    If Trim(Chart) <> "" Then Sql = Sql & " AND js_chart = '" & EscapeSqlValue(Chart) & "' "
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, jyTbl, False) = True Then
                     Sql = " DELETE FROM " & jyTbl & " "
-                    Sql = Sql & " WHERE jy_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND jy_ymd <= '" & EscapeSql(Eymd) & "' "
-                    If Trim(Chart) <> "" Then Sql = Sql & " AND jy_chart = '" & EscapeSql(Chart) & "' "
+                    Sql = Sql & " WHERE jy_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND jy_ymd <= '" & EscapeSqlValue(Eymd) & "' "
+                    If Trim(Chart) <> "" Then Sql = Sql & " AND jy_chart = '" & EscapeSqlValue(Chart) & "' "
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, kbTbl, False) = True Then
                     Sql = " DELETE FROM " & kbTbl & " "
-                    Sql = Sql & " WHERE kb_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND kb_ymd <= '" & EscapeSql(Eymd) & "' "
+                    Sql = Sql & " WHERE kb_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND kb_ymd <= '" & EscapeSqlValue(Eymd) & "' "
                     If Trim(Chart) <> "" Then
-                        Sql = Sql & " AND kb_chart = '" & EscapeSql(Chart) & "' "
+                        Sql = Sql & " AND kb_chart = '" & EscapeSqlValue(Chart) & "' "
                     End If
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, jiTbl, False) = True Then
                     Sql = " DELETE FROM " & jiTbl & " "
-                    Sql = Sql & " WHERE ji_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND ji_ymd <= '" & EscapeSql(Eymd) & "' "
+                    Sql = Sql & " WHERE ji_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND ji_ymd <= '" & EscapeSqlValue(Eymd) & "' "
                     If Trim(Chart) <> "" Then
-                        Sql = Sql & " AND ji_chart = '" & EscapeSql(Chart) & "' "
+                        Sql = Sql & " AND ji_chart = '" & EscapeSqlValue(Chart) & "' "
                     End If
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, syTbl, False) = True Then
                     Sql = " DELETE FROM " & syTbl & " "
-                    Sql = Sql & " WHERE sy_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND sy_ymd <= '" & EscapeSql(Eymd) & "' "
+                    Sql = Sql & " WHERE sy_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND sy_ymd <= '" & EscapeSqlValue(Eymd) & "' "
                     If Trim(Chart) <> "" Then
-                        Sql = Sql & " AND sy_chart = '" & EscapeSql(Chart) & "' "
+                        Sql = Sql & " AND sy_chart = '" & EscapeSqlValue(Chart) & "' "
                     End If
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
@@ -285,57 +278,57 @@ Partial Public Class frmEMRDesInput
                 ' other tables of the same month.
                 If TableExist(myCon, "", dbName, dbn, False) = True Then
                     Sql = " DELETE FROM " & dbn & " "
-                    Sql = Sql & " WHERE jr_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND jr_ymd <= '" & EscapeSql(Eymd) & "' "
+                    Sql = Sql & " WHERE jr_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND jr_ymd <= '" & EscapeSqlValue(Eymd) & "' "
                     If Trim(Chart) <> "" Then
-                        Sql = Sql & " AND jr_chart = '" & EscapeSql(Chart) & "' "
+                        Sql = Sql & " AND jr_chart = '" & EscapeSqlValue(Chart) & "' "
                     End If
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, jnKey, False) = True Then
                     Sql = " DELETE FROM " & jnKey & " "
-                    If Trim(Chart) <> "" Then Sql = Sql & " WHERE jn_chart = '" & EscapeSql(Chart) & "' "
+                    If Trim(Chart) <> "" Then Sql = Sql & " WHERE jn_chart = '" & EscapeSqlValue(Chart) & "' "
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, jcKey, False) = True Then
                     Sql = " DELETE FROM " & jcKey & " "
-                    Sql = Sql & " WHERE jc_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND jc_ymd <= '" & EscapeSql(Eymd) & "' "
-                    If Trim(Chart) <> "" Then Sql = Sql & " AND jc_chart = '" & EscapeSql(Chart) & "' "
+                    Sql = Sql & " WHERE jc_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND jc_ymd <= '" & EscapeSqlValue(Eymd) & "' "
+                    If Trim(Chart) <> "" Then Sql = Sql & " AND jc_chart = '" & EscapeSqlValue(Chart) & "' "
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, jsKey, False) = True Then
                     Sql = " DELETE FROM " & jsKey & " "
-                    Sql = Sql & " WHERE js_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND js_ymd <= '" & EscapeSql(Eymd) & "' "
-                    If Trim(Chart) <> "" Then Sql = Sql & " AND js_chart = '" & EscapeSql(Chart) & "' "
+                    Sql = Sql & " WHERE js_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND js_ymd <= '" & EscapeSqlValue(Eymd) & "' "
+                    If Trim(Chart) <> "" Then Sql = Sql & " AND js_chart = '" & EscapeSqlValue(Chart) & "' "
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, jyKey, False) = True Then
                     Sql = " DELETE FROM " & jyKey & " "
-                    Sql = Sql & " WHERE jy_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND jy_ymd <= '" & EscapeSql(Eymd) & "' "
-                    If Trim(Chart) <> "" Then Sql = Sql & " AND jy_chart = '" & EscapeSql(Chart) & "' "
+                    Sql = Sql & " WHERE jy_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND jy_ymd <= '" & EscapeSqlValue(Eymd) & "' "
+                    If Trim(Chart) <> "" Then Sql = Sql & " AND jy_chart = '" & EscapeSqlValue(Chart) & "' "
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, kbKey, False) = True Then
                     Sql = " DELETE FROM " & kbKey & " "
-                    Sql = Sql & " WHERE kb_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND kb_ymd <= '" & EscapeSql(Eymd) & "' "
-                    If Trim(Chart) <> "" Then Sql = Sql & " AND kb_chart = '" & EscapeSql(Chart) & "' "
+                    Sql = Sql & " WHERE kb_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND kb_ymd <= '" & EscapeSqlValue(Eymd) & "' "
+                    If Trim(Chart) <> "" Then Sql = Sql & " AND kb_chart = '" & EscapeSqlValue(Chart) & "' "
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
 
                 If TableExist(myCon, "", dbName, hkTbl, False) = True Then
                     Sql = " DELETE FROM " & hkTbl & " "
-                    Sql = Sql & " WHERE jr_ymd >= '" & EscapeSql(Symd) & "' "
-                    Sql = Sql & " AND jr_ymd <= '" & EscapeSql(Eymd) & "' "
-                    If Trim(Chart) <> "" Then Sql = Sql & " AND jr_chart = '" & EscapeSql(Chart) & "' "
+                    Sql = Sql & " WHERE jr_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                    Sql = Sql & " AND jr_ymd <= '" & EscapeSqlValue(Eymd) & "' "
+                    If Trim(Chart) <> "" Then Sql = Sql & " AND jr_chart = '" & EscapeSqlValue(Chart) & "' "
                     My_EXECUTE(myCon, Sql, dbName)
                 End If
             End If
@@ -392,9 +385,9 @@ Partial Public Class frmEMRDesInput
             End If
 
             Sql = " DELETE FROM " & tbl & " "
-            Sql = Sql & " WHERE dd_ymd >= '" & EscapeSql(Symd) & "' "
-            Sql = Sql & " AND dd_ymd <= '" & EscapeSql(Eymd) & "' "
-            If Trim(Chart) <> "" Then Sql = Sql & " AND dd_chart = '" & EscapeSql(Chart) & "' "
+            Sql = Sql & " WHERE dd_ymd >= '" & EscapeSqlValue(Symd) & "' "
+            Sql = Sql & " AND dd_ymd <= '" & EscapeSqlValue(Eymd) & "' "
+            If Trim(Chart) <> "" Then Sql = Sql & " AND dd_chart = '" & EscapeSqlValue(Chart) & "' "
             My_EXECUTE(myCon, Sql, WSREC.DBDir)
         Next
         dt = Nothing
@@ -444,17 +437,17 @@ Partial Public Class frmEMRDesInput
 
             If TableExist(myCon, "", WSREC.DBDir, tiTbl, False) = True Then
                 Sql = " DELETE FROM " & tiTbl & " "
-                Sql = Sql & " WHERE tt_snymd >= '" & EscapeSql(Symd) & "' "
-                Sql = Sql & " AND tt_snymd <= '" & EscapeSql(Eymd) & "' "
-                If Trim(Chart) <> "" Then Sql = Sql & " AND tt_chart = '" & EscapeSql(Chart) & "' "
+                Sql = Sql & " WHERE tt_snymd >= '" & EscapeSqlValue(Symd) & "' "
+                Sql = Sql & " AND tt_snymd <= '" & EscapeSqlValue(Eymd) & "' "
+                If Trim(Chart) <> "" Then Sql = Sql & " AND tt_chart = '" & EscapeSqlValue(Chart) & "' "
                 My_EXECUTE(myCon, Sql, WSREC.DBDir)
             End If
 
             If TableExist(myCon, "", WSREC.DBDir, tb, False) = True Then
                 Sql = " DELETE FROM " & tb & " "
-                Sql = Sql & " WHERE sn_ymd >= '" & EscapeSql(Symd) & "' "
-                Sql = Sql & " AND sn_ymd <= '" & EscapeSql(Eymd) & "' "
-                If Trim(Chart) <> "" Then Sql = Sql & " AND sn_chart = '" & EscapeSql(Chart) & "' "
+                Sql = Sql & " WHERE sn_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                Sql = Sql & " AND sn_ymd <= '" & EscapeSqlValue(Eymd) & "' "
+                If Trim(Chart) <> "" Then Sql = Sql & " AND sn_chart = '" & EscapeSqlValue(Chart) & "' "
                 My_EXECUTE(myCon, Sql, WSREC.DBDir)
             End If
         Next
@@ -473,9 +466,9 @@ Partial Public Class frmEMRDesInput
         Dim snAuto As Double
 
         Sql = " SELECT sn_auto FROM " & snTbl & " "
-        Sql = Sql & " WHERE sn_ymd >= '" & EscapeSql(Symd) & "' "
-        Sql = Sql & " AND sn_ymd <= '" & EscapeSql(Eymd) & "' "
-        If Trim(Chart) <> "" Then Sql = Sql & " AND sn_chart = '" & EscapeSql(Chart) & "' "
+        Sql = Sql & " WHERE sn_ymd >= '" & EscapeSqlValue(Symd) & "' "
+        Sql = Sql & " AND sn_ymd <= '" & EscapeSqlValue(Eymd) & "' "
+        If Trim(Chart) <> "" Then Sql = Sql & " AND sn_chart = '" & EscapeSqlValue(Chart) & "' "
 
         Dim dt As DataTable = My_SELECT(myCon, Sql, WSREC.DBDir)
 

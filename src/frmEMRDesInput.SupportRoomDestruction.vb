@@ -66,26 +66,18 @@ Partial Public Class frmEMRDesInput
 
         Return result
     End Function
-    ''' <summary>
-    ''' Nothing becomes "", so the SQL gets an empty literal instead of failing. EscapeString makes
-    ''' the value safe to place inside single quotes.
-    ''' </summary>
-    Private Shared Function SqlText(ByVal value As String) As String
-        If value Is Nothing Then Return ""
-        Return MySqlHelper.EscapeString(value)
-    End Function
     Private Function gdDestruction(ByVal gdTbl As String, ByVal Symd As String, ByVal Eymd As String, Optional ByVal Chart As String = "") As Boolean
         ' The table name is added without escaping. Callers must pass only the fixed names used
         ' above.
         Dim SQL As String = " DELETE FROM " & gdTbl & " "
         ' Both ends are inclusive. yyyyMMdd strings compare correctly as text because they have a
         ' fixed width.
-        SQL = SQL & " WHERE gd_ymd >= '" & SqlText(Symd) & "' "
-        SQL = SQL & " AND gd_ymd <= '" & SqlText(Eymd) & "' "
+        SQL = SQL & " WHERE gd_ymd >= '" & EscapeSqlValue(Symd) & "' "
+        SQL = SQL & " AND gd_ymd <= '" & EscapeSqlValue(Eymd) & "' "
 
         ' A blank or all-space chart deletes the range for every patient.
         If Trim(Chart) <> "" Then
-            SQL = SQL & "AND gd_chart = '" & SqlText(Chart) & "' "
+            SQL = SQL & "AND gd_chart = '" & EscapeSqlValue(Chart) & "' "
         End If
 
         My_EXECUTE(myCon, SQL, WSREC.DBDir)
@@ -97,7 +89,7 @@ Partial Public Class frmEMRDesInput
         ' Only column 0 is read below, so this alias does not affect the loop.
         Dim colName As String = "tables_in_" & dbName
         Dim SQL As String = " SELECT table_name as " & colName & " FROM information_schema.tables "
-        SQL = SQL & " WHERE table_schema = '" & SqlText(dbName) & "' AND table_name LIKE 'ch%' ORDER BY table_name asc "
+        SQL = SQL & " WHERE table_schema = '" & EscapeSqlValue(dbName) & "' AND table_name LIKE 'ch%' ORDER BY table_name asc "
 
         Dim dt As DataTable = My_SELECT(myCon, SQL, WSREC.DBDir)
 
@@ -129,20 +121,20 @@ Partial Public Class frmEMRDesInput
 
             If TableExist(myCon, "", dbName, tbl, False) Then
                 SQL = " DELETE FROM " & tbl & " "
-                SQL = SQL & " WHERE ch_ymd >= '" & SqlText(Symd) & "' "
-                SQL = SQL & " AND ch_ymd <= '" & SqlText(Eymd) & "' "
+                SQL = SQL & " WHERE ch_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                SQL = SQL & " AND ch_ymd <= '" & EscapeSqlValue(Eymd) & "' "
                 If Trim(Chart) <> "" Then
-                    SQL = SQL & " AND ch_chart = '" & SqlText(Chart) & "' "
+                    SQL = SQL & " AND ch_chart = '" & EscapeSqlValue(Chart) & "' "
                 End If
                 My_EXECUTE(myCon, SQL, dbName)
             End If
 
             If TableExist(myCon, "", dbName, dchart, False) Then
                 SQL = " DELETE FROM " & dchart & " "
-                SQL = SQL & " WHERE ch_ymd >= '" & SqlText(Symd) & "' "
-                SQL = SQL & " AND ch_ymd <= '" & SqlText(Eymd) & "' "
+                SQL = SQL & " WHERE ch_ymd >= '" & EscapeSqlValue(Symd) & "' "
+                SQL = SQL & " AND ch_ymd <= '" & EscapeSqlValue(Eymd) & "' "
                 If Trim(Chart) <> "" Then
-                    SQL = SQL & " AND ch_chart = '" & SqlText(Chart) & "' "
+                    SQL = SQL & " AND ch_chart = '" & EscapeSqlValue(Chart) & "' "
                 End If
                 My_EXECUTE(myCon, SQL, dbName)
             End If
@@ -151,10 +143,10 @@ Partial Public Class frmEMRDesInput
                 SQL = " DELETE FROM " & dlabo & " "
                 ' la_key holds the date at characters 21–28 and the chart at 6–13 (MySQL MID is
                 ' 1-based).
-                SQL = SQL & " WHERE MID(la_key, 21, 8) >= '" & SqlText(Symd) & "' "
-                SQL = SQL & " AND mid(la_key, 21, 8) <= '" & SqlText(Eymd) & "' "
+                SQL = SQL & " WHERE MID(la_key, 21, 8) >= '" & EscapeSqlValue(Symd) & "' "
+                SQL = SQL & " AND mid(la_key, 21, 8) <= '" & EscapeSqlValue(Eymd) & "' "
                 If Trim(Chart) <> "" Then
-                    SQL = SQL & " AND MID(la_key, 6, 8) = '" & SqlText(Chart) & "' "
+                    SQL = SQL & " AND MID(la_key, 6, 8) = '" & EscapeSqlValue(Chart) & "' "
                 End If
                 My_EXECUTE(myCon, SQL, dbName)
             End If
@@ -164,30 +156,30 @@ Partial Public Class frmEMRDesInput
 
         If TableExist(myCon, "", WSREC.DBDir, "breport", False) Then
             SQL = " DELETE FROM breport "
-            SQL = SQL & " WHERE bre_ymd >= '" & SqlText(Symd) & "' "
-            SQL = SQL & " AND bre_ymd <= '" & SqlText(Eymd) & "' "
+            SQL = SQL & " WHERE bre_ymd >= '" & EscapeSqlValue(Symd) & "' "
+            SQL = SQL & " AND bre_ymd <= '" & EscapeSqlValue(Eymd) & "' "
             If Trim(Chart) <> "" Then
-                SQL = SQL & " AND bre_chart = '" & SqlText(Chart) & "' "
+                SQL = SQL & " AND bre_chart = '" & EscapeSqlValue(Chart) & "' "
             End If
             My_EXECUTE(myCon, SQL, WSREC.DBDir)
         End If
 
         If TableExist(myCon, "", WSREC.DBDir, "fd", False) Then
             SQL = " DELETE FROM fd "
-            SQL = SQL & " WHERE fd_ymd >= '" & SqlText(Symd) & "' "
-            SQL = SQL & " AND fd_ymd <= '" & SqlText(Eymd) & "' "
+            SQL = SQL & " WHERE fd_ymd >= '" & EscapeSqlValue(Symd) & "' "
+            SQL = SQL & " AND fd_ymd <= '" & EscapeSqlValue(Eymd) & "' "
             If Trim(Chart) <> "" Then
-                SQL = SQL & " AND fd_chart = '" & SqlText(Chart) & "' "
+                SQL = SQL & " AND fd_chart = '" & EscapeSqlValue(Chart) & "' "
             End If
             My_EXECUTE(myCon, SQL, WSREC.DBDir)
         End If
 
         If TableExist(myCon, "", WSREC.DBDir, "besiklist", False) Then
             SQL = " DELETE FROM besiklist "
-            SQL = SQL & " WHERE bl_ymd >= '" & SqlText(Symd) & "' "
-            SQL = SQL & " AND bl_ymd <= '" & SqlText(Eymd) & "' "
+            SQL = SQL & " WHERE bl_ymd >= '" & EscapeSqlValue(Symd) & "' "
+            SQL = SQL & " AND bl_ymd <= '" & EscapeSqlValue(Eymd) & "' "
             If Trim(Chart) <> "" Then
-                SQL = SQL & " AND bl_chart = '" & SqlText(Chart) & "' "
+                SQL = SQL & " AND bl_chart = '" & EscapeSqlValue(Chart) & "' "
             End If
             My_EXECUTE(myCon, SQL, WSREC.DBDir)
         End If
