@@ -171,12 +171,12 @@ Partial Public Class frmEMRDesInput
     End Sub
 
     Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles btnExcel.Click
-        SaveExcelXlsx($"의무기록파기등록({GetDistoryName(_listRecord.Gubun)})", sprList, False, False, True, True, False)
+        SaveExcelXlsx($"의무기록파기등록({GetGubunName(_listRecord.Gubun)})", sprList, False, False, True, True, False)
     End Sub
 
     Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
         Dim TitleName = $"의 무 기 록 파 기 등 록"
-        Dim SubTitleName = $"파기구분: {GetDistoryName(_listRecord.Gubun)}"
+        Dim SubTitleName = $"파기구분: {GetGubunName(_listRecord.Gubun)}"
         Dim PeriodText = $"조회기간: {sFormat(_listRecord.Symd, "0000-00-00")} ~ {sFormat(_listRecord.Eymd, "0000-00-00")}"
 
         clsSpreadPrint.EasyPrint(sprList, sprList.ActiveSheetIndex, TitleName, SubTitleName, PeriodText, "Page:/p",

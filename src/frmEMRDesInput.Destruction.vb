@@ -7,7 +7,7 @@ Partial Public Class frmEMRDesInput
     ''' <summary>
     ''' Unknown codes give Nothing, which leaves a combo item holding only the code.
     ''' </summary>
-    Private Function GetDistoryName(ByVal gubun As String) As String
+    Private Function GetGubunName(ByVal gubun As String) As String
         Select Case gubun
             Case "00"
                 Return "환자명부(인적사항)(10년)"
@@ -29,7 +29,7 @@ Partial Public Class frmEMRDesInput
     Private Sub AddComboGubun()
         With cmbGubun.Items
             For Each gubun As String In {"00", "01", "02", "03", "04", "10"}
-                .Add(String.Format("{0} {1}", gubun, GetDistoryName(gubun)))
+                .Add(String.Format("{0} {1}", gubun, GetGubunName(gubun)))
             Next
         End With
     End Sub

@@ -120,7 +120,7 @@ Partial Public Class frmEMRDesInput
         Dim dbn As String
         Dim psaup As String
         Dim hanbang As String
-        Dim Error_Renamed As Boolean
+        Dim bResult As Boolean
 
         For Each r As DataRow In dt.Rows
             psaup = Trim(r.Item("doctor_saup") & "")
@@ -134,11 +134,11 @@ Partial Public Class frmEMRDesInput
             ' The result becomes True once any database reports True. That happens whenever a
             ' database has at least one jr table, even if nothing matched.
             If jinryoDatabaseDestruction(Symd, Eymd, dbn, psaup, IIf(hanbang = "1", True, False), Chart) = True Then
-                Error_Renamed = True
+                bResult = True
             End If
         Next
         dt = Nothing
-        Return Error_Renamed
+        Return bResult
     End Function
 
     Private Function jinryoDatabaseDestruction(ByVal Symd As String _
@@ -161,7 +161,7 @@ Partial Public Class frmEMRDesInput
         Dim jyKey As String = ""
         Dim kbKey As String = ""
         Dim hkTbl As String = ""
-        Dim dbn As String = ""
+        Dim jrTbl As String = ""
 
         ' The bar restarts at zero for each clinic database, so it shows progress within one
         ' database, not over all of them.
@@ -185,14 +185,14 @@ Partial Public Class frmEMRDesInput
             Application.DoEvents()
             cnt = cnt + 1
             totCnt = dt.Rows.Count
-            dbn = Trim(r(0) & "")
+            jrTbl = Trim(r(0) & "")
             ' The last six characters of the table name are compared as text with the first six of
             ' Symd and Eymd, so both must be fixed-width digits. For example, with Symd 20240115
             ' and Eymd 20240620, jr202403 is handled because "202403" lies between "202401" and
             ' "202406", while jr202312 is skipped.
-            If Not (Microsoft.VisualBasic.Right(dbn, 6) < Microsoft.VisualBasic.Left(Symd, 6) _
-                    Or Microsoft.VisualBasic.Right(dbn, 6) > Microsoft.VisualBasic.Left(Eymd, 6)) Then
-                Dim vf As String = Microsoft.VisualBasic.Right(dbn, 6)
+            If Not (Microsoft.VisualBasic.Right(jrTbl, 6) < Microsoft.VisualBasic.Left(Symd, 6) _
+                    Or Microsoft.VisualBasic.Right(jrTbl, 6) > Microsoft.VisualBasic.Left(Eymd, 6)) Then
+                Dim vf As String = Microsoft.VisualBasic.Right(jrTbl, 6)
                 hkTbl = "cjr" & vf
                 jnKey = "cjn" & vf
                 jcKey = "cjc" & vf
@@ -274,10 +274,10 @@ Partial Public Class frmEMRDesInput
                 End If
 
 
-                ' dbn still holds the jr table name from SHOW TABLES. It is cleared after the
+                ' jrTbl holds the jr table name from SHOW TABLES. It is cleared after the
                 ' other tables of the same month.
-                If TableExist(myCon, "", dbName, dbn, False) = True Then
-                    Sql = " DELETE FROM " & dbn & " "
+                If TableExist(myCon, "", dbName, jrTbl, False) = True Then
+                    Sql = " DELETE FROM " & jrTbl & " "
                     Sql = Sql & " WHERE jr_ymd >= '" & EscapeSqlValue(Symd) & "' "
                     Sql = Sql & " AND jr_ymd <= '" & EscapeSqlValue(Eymd) & "' "
                     If Trim(Chart) <> "" Then

@@ -556,22 +556,22 @@ Partial Public Class frmEMRDesInput
         terms = False
 
         Dim snTbl As String
-        Dim yymm As String
+        Dim yyyy As String
         For Each drs As DataRow In ds.Rows
             Application.DoEvents()
             snTbl = Trim(CStr(drs.Item(0) & ""))
 
-            ' Despite the variable name, these four characters are compared with the first four
-            ' characters (the year) of the start and end dates. For example, sn2019 is kept for
+            ' These four characters are compared with the first four characters (the year) of the
+            ' start and end dates. For example, sn2019 is kept for
             ' 20180101–20201231.
-            yymm = Mid(snTbl, 3, 4) '' 2019.08.08(목) 환자명부테이블과 동일-_-
+            yyyy = Mid(snTbl, 3, 4) '' 2019.08.08(목) 환자명부테이블과 동일-_-
             ' Only names of exactly six characters with four digits after "sn" are kept.
-            If Not (Len(snTbl) = 6 And IsNumeric(yymm)) Then
+            If Not (Len(snTbl) = 6 And IsNumeric(yyyy)) Then
                 Continue For
             End If
             ' Ranges are compared by year only, so a partial year still includes that year's whole
             ' table.
-            If Trim(yymm) < Microsoft.VisualBasic.Left(edlR.Symd, 4) Or Trim(yymm) > Microsoft.VisualBasic.Left(edlR.Eymd, 4) Then
+            If Trim(yyyy) < Microsoft.VisualBasic.Left(edlR.Symd, 4) Or Trim(yyyy) > Microsoft.VisualBasic.Left(edlR.Eymd, 4) Then
                 Continue For
             End If
 

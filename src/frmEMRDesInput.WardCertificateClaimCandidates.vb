@@ -88,8 +88,8 @@ Partial Public Class frmEMRDesInput
         Dim ICount As Integer
         Dim intRow As Integer
         Dim FlgOK As Boolean
-        Dim esclR As emrDesSubListRecord = Nothing
-        esclR = New emrDesSubListRecord
+        Dim edslR As emrDesSubListRecord = Nothing
+        edslR = New emrDesSubListRecord
 
         ' Progress restarts from zero for each kind.
         Bar.Value = 0
@@ -188,35 +188,35 @@ Partial Public Class frmEMRDesInput
         For Each DtR In Dt.Rows
             ' The same record object is reused for every patient. Clearing it first stops values
             ' from the previous patient carrying into fields that are not set below, such as Auto.
-            Call modEMRDesType.edslRecordClear(esclR)
+            Call modEMRDesType.edslRecordClear(edslR)
             intRow = intRow + 1
-            esclR.edlAuto = edlR.Auto
+            edslR.edlAuto = edlR.Auto
             ' A null chart concatenates to "", so that row is skipped at the insert check.
-            esclR.Chart = Trim(DtR("Chart") & "")
-            esclR.Gubun = edlR.Gubun
-            esclR.Kind = Kind
-            esclR.Symd = Trim(DtR("symd") & "")
-            esclR.Eymd = Trim(DtR("eymd") & "")
-            esclR.Count = DtR("Count")
-            esclR.gubunName = edlR.gubunName
-            esclR.kindName = KindName
-            esclR.databaseName = WSREC.DBDir
-            esclR.tableName = tableName
-            esclR.Suname = wjSunameSeek(esclR.Chart, esclR.Sex, esclR.birthDay)
-            esclR.Etc1 = ""
-            esclR.Etc2 = ""
-            esclR.Etc3 = ""
-            esclR.Etc4 = ""
-            esclR.Etc5 = ""
+            edslR.Chart = Trim(DtR("Chart") & "")
+            edslR.Gubun = edlR.Gubun
+            edslR.Kind = Kind
+            edslR.Symd = Trim(DtR("symd") & "")
+            edslR.Eymd = Trim(DtR("eymd") & "")
+            edslR.Count = DtR("Count")
+            edslR.gubunName = edlR.gubunName
+            edslR.kindName = KindName
+            edslR.databaseName = WSREC.DBDir
+            edslR.tableName = tableName
+            edslR.Suname = wjSunameSeek(edslR.Chart, edslR.Sex, edslR.birthDay)
+            edslR.Etc1 = ""
+            edslR.Etc2 = ""
+            edslR.Etc3 = ""
+            edslR.Etc4 = ""
+            edslR.Etc5 = ""
             ' Symd and Eymd are the patient's actual first and last dates. SSymd and SEymd keep
             ' the requested period.
-            esclR.SSymd = edlR.Symd
-            esclR.SEymd = edlR.Eymd
+            edslR.SSymd = edlR.Symd
+            edslR.SEymd = edlR.Eymd
             ' Rows with a blank chart are not saved but still advance the progress bar.
-            If Trim(esclR.Chart) <> "" Then
+            If Trim(edslR.Chart) <> "" Then
                 ' One failed insert does not stop the loop. The result is True if any insert
                 ' succeeded.
-                If edslTableInsert(myCon, "emrdessublist" & COMNAME, esclR, "test") = True Then FlgOK = True
+                If edslTableInsert(myCon, "emrdessublist" & COMNAME, edslR, "test") = True Then FlgOK = True
             End If
             ' Example: after row 2 of 3, (2 / 3) * 100 = 66.67, which becomes 67 when stored in
             ' the integer Value.

@@ -244,7 +244,7 @@ Partial Public Class frmEMRDesInput
 		
 		Dim I As Integer
 		Dim K As Integer
-		Dim cl_saup As String
+		Dim Saup As String
 		Dim dbNAME As String
 		Dim DR As DataRow
 		Dim myDT As DataTable
@@ -267,25 +267,25 @@ Partial Public Class frmEMRDesInput
 		bRtn = False
 
 		For Each DR In myDT.Rows
-			cl_saup = Trim(( DR("doctor_saup")) & "")
+			Saup = Trim(( DR("doctor_saup")) & "")
 			If Trim(Trim(( DR("doctor_hanbang")) & "")) = "1" Then
-				dbNAME = WSREC.Setup38 & cl_saup
-				If chungDatabaseDestruction(Symd, Eymd, dbNAME, cl_saup, True, Chart) = True Then
+				dbNAME = WSREC.Setup38 & Saup
+				If chungDatabaseDestruction(Symd, Eymd, dbNAME, Saup, True, Chart) = True Then
 					bRtn = True
 				End If
-				dbNAME = WSREC.Setup39 & cl_saup
-				If chungDatabaseDestruction(Symd, Eymd, dbNAME, cl_saup, True, Chart) = True Then
+				dbNAME = WSREC.Setup39 & Saup
+				If chungDatabaseDestruction(Symd, Eymd, dbNAME, Saup, True, Chart) = True Then
 					bRtn = True
 				End If
 			Else
 				'Gdisk Data Destruction
-				dbNAME = WSREC.GdiskDir & cl_saup
-				If chungDatabaseDestruction(Symd, Eymd, dbNAME, cl_saup, False, Chart) = True Then
+				dbNAME = WSREC.GdiskDir & Saup
+				If chungDatabaseDestruction(Symd, Eymd, dbNAME, Saup, False, Chart) = True Then
 					bRtn = True
 				End If
 				'Disk Data Destruction
-				dbNAME = WSREC.DiskDir & cl_saup
-				If chungDatabaseDestruction(Symd, Eymd, dbNAME, cl_saup, False, Chart) = True Then
+				dbNAME = WSREC.DiskDir & Saup
+				If chungDatabaseDestruction(Symd, Eymd, dbNAME, Saup, False, Chart) = True Then
 					bRtn = True
 				End If
 			End If
