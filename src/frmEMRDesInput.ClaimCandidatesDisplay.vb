@@ -175,7 +175,7 @@ Partial Public Class frmEMRDesInput
     End Sub
 
     Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
-        Dim TitleName = $"의 무 기 록 파 기 등 록"
+        Dim TitleName = "의 무 기 록 파 기 등 록"
         Dim SubTitleName = $"파기구분: {GetGubunName(_listRecord.Gubun)}"
         Dim PeriodText = $"조회기간: {sFormat(_listRecord.Symd, "0000-00-00")} ~ {sFormat(_listRecord.Eymd, "0000-00-00")}"
 

@@ -342,7 +342,7 @@ Partial Public Class frmEMRDesInput
                 SQL = " DELETE FROM wj "
                 SQL = SQL + " WHERE wj_chart = '" & sChart & "' "
                 My_EXECUTE(myCon, SQL, WSREC.DBDir)
-                Bar.Value = CLng((iPBarvalue / PBarmax) * 100)
+                Bar.Value = (iPBarvalue / PBarmax) * 100
             Next
 
             emrT = Nothing

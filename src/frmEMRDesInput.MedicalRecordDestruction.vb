@@ -133,7 +133,7 @@ Partial Public Class frmEMRDesInput
 
             ' The result becomes True once any database reports True. That happens whenever a
             ' database has at least one jr table, even if nothing matched.
-            If jinryoDatabaseDestruction(Symd, Eymd, dbn, psaup, IIf(hanbang = "1", True, False), Chart) = True Then
+            If jinryoDatabaseDestruction(Symd, Eymd, dbn, psaup, hanbang = "1", Chart) = True Then
                 bResult = True
             End If
         Next
@@ -335,7 +335,7 @@ Partial Public Class frmEMRDesInput
             ' Progress counts every jr table listed, including skipped months. For example, the
             ' 3rd of 12 tables gives 25. totCnt is never zero here because an empty list returned
             ' earlier.
-            Bar.Value = CInt((cnt / totCnt) * 100)
+            Bar.Value = (cnt / totCnt) * 100
         Next
         dt.Dispose()
 

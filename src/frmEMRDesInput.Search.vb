@@ -180,20 +180,20 @@ Partial Public Class frmEMRDesInput
             With desSub
                 .Auto = 0
                 .edlAuto = edlR.Auto
-                .Chart = Trim(CStr(drs.Item("wj_chart") & ""))
+                .Chart = Trim(drs.Item("wj_chart") & "")
                 .Gubun = edlR.Gubun
                 ' Registry rows are always recorded as kind "01", with a count of 1 per chart.
                 .Kind = "01"
-                .Symd = Trim(CStr(drs.Item("wj_fymd") & ""))
-                .Eymd = Trim(CStr(drs.Item("wj_lymd") & ""))
+                .Symd = Trim(drs.Item("wj_fymd") & "")
+                .Eymd = Trim(drs.Item("wj_lymd") & "")
                 .Count = 1
                 .gubunName = edlR.gubunName
                 .kindName = "환자명부"
                 .databaseName = WSREC.DBDir
                 .tableName = "wj"
-                .Suname = Trim(CStr(drs.Item("wj_suname") & ""))
-                .Sex = Trim(CStr(drs.Item("wj_sex") & ""))
-                .birthDay = Trim(CStr(drs.Item("wj_birthday") & ""))
+                .Suname = Trim(drs.Item("wj_suname") & "")
+                .Sex = Trim(drs.Item("wj_sex") & "")
+                .birthDay = Trim(drs.Item("wj_birthday") & "")
 
                 .Etc1 = ""
                 .Etc2 = ""
@@ -298,8 +298,8 @@ Partial Public Class frmEMRDesInput
         terms = False
         For Each drs As DataRow In ds.Rows
 
-            Saup = Trim(CStr(drs.Item("doctor_saup") & ""))
-            HanBang = Trim(CStr(drs.Item("doctor_hanbang") & ""))
+            Saup = Trim(drs.Item("doctor_saup") & "")
+            HanBang = Trim(drs.Item("doctor_hanbang") & "")
 
             If Trim(HanBang) = "1" Then
                 dbname = WSREC.MisDir & Saup
@@ -313,7 +313,7 @@ Partial Public Class frmEMRDesInput
                 kind = _gubunRecords(1).KindRecords(1).Kind
                 kindName = _gubunRecords(1).KindRecords(1).kindName
             End If
-            If jinryoDatabaseCheck(edlR, dbname, Saup, kind, kindName, IIf(HanBang = "1", True, False)) = True Then
+            If jinryoDatabaseCheck(edlR, dbname, Saup, kind, kindName, HanBang = "1") = True Then
                 terms = True
             End If
         Next
@@ -336,7 +336,7 @@ Partial Public Class frmEMRDesInput
         Dim terms As Boolean
         terms = False
         For Each drs As DataRow In ds.Rows
-            jrTbl = Trim(CStr(drs.Item(0) & ""))
+            jrTbl = Trim(drs.Item(0) & "")
             ' Characters 3–8 of the jr table name are compared with the yyyyMM part of the range.
             ' For example, with 20210115–20210610, tables jr202101 to jr202106 are scanned and
             ' jr202012 is skipped. Whole months are kept here, and the row query then trims to
@@ -398,12 +398,12 @@ Partial Public Class frmEMRDesInput
             With desSub
                 .Auto = 0
                 .edlAuto = edlR.Auto
-                .Chart = Trim(CStr(drs.Item("jr_chart") & ""))
+                .Chart = Trim(drs.Item("jr_chart") & "")
                 .Gubun = edlR.Gubun
                 .Kind = Kind
 
-                .Symd = Trim(CStr(drs.Item("jr_symd") & ""))
-                .Eymd = Trim(CStr(drs.Item("jr_eymd") & ""))
+                .Symd = Trim(drs.Item("jr_symd") & "")
+                .Eymd = Trim(drs.Item("jr_eymd") & "")
                 .Count = drs.Item("jr_count")
 
                 .gubunName = edlR.gubunName
@@ -453,7 +453,7 @@ Partial Public Class frmEMRDesInput
         Dim ddTbl As String
         For Each drs As DataRow In ds.Rows
             Application.DoEvents()
-            ddTbl = Trim(CStr(drs.Item(0) & ""))
+            ddTbl = Trim(drs.Item(0) & "")
 
             If Hanbang = True Then
                 ' The LIKE prefix alone also matches unrelated tables. For example, "doctor"
@@ -509,13 +509,13 @@ Partial Public Class frmEMRDesInput
             With desSub
                 .Auto = 0
                 .edlAuto = edlR.Auto
-                .Chart = Trim(CStr(drs.Item("dd_chart") & ""))
+                .Chart = Trim(drs.Item("dd_chart") & "")
                 .Gubun = edlR.Gubun
                 .Kind = Kind
 
-                .Symd = Trim(CStr(drs.Item("dd_symd") & ""))
-                .Eymd = Trim(CStr(drs.Item("dd_eymd") & ""))
-                .Count = CInt((drs.Item("dd_count")))
+                .Symd = Trim(drs.Item("dd_symd") & "")
+                .Eymd = Trim(drs.Item("dd_eymd") & "")
+                .Count = drs.Item("dd_count")
 
                 .gubunName = edlR.gubunName
                 .kindName = kindName
@@ -559,7 +559,7 @@ Partial Public Class frmEMRDesInput
         Dim yyyy As String
         For Each drs As DataRow In ds.Rows
             Application.DoEvents()
-            snTbl = Trim(CStr(drs.Item(0) & ""))
+            snTbl = Trim(drs.Item(0) & "")
 
             ' These four characters are compared with the first four characters (the year) of the
             ' start and end dates. For example, sn2019 is kept for

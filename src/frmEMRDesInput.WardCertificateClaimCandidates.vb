@@ -88,8 +88,7 @@ Partial Public Class frmEMRDesInput
         Dim ICount As Integer
         Dim intRow As Integer
         Dim FlgOK As Boolean
-        Dim edslR As emrDesSubListRecord = Nothing
-        edslR = New emrDesSubListRecord
+        Dim edslR As New emrDesSubListRecord
 
         ' Progress restarts from zero for each kind.
         Bar.Value = 0
@@ -235,8 +234,7 @@ Partial Public Class frmEMRDesInput
         Dim Dt As DataTable = Nothing
         Dim DtR As DataRow = Nothing
         Dim FlgOK As Boolean
-        Dim clR As emrDesSubListRecord = Nothing
-        clR = New emrDesSubListRecord
+        Dim clR As New emrDesSubListRecord
 
         Bar.Value = 0
         sql = " SELECT cl_chart, cl_dc, cl_form, cl_formname, COUNT(*) as cl_count, MIN(cl_balhang) AS cl_symd, MAX(cl_balhang) AS cl_eymd "
@@ -324,7 +322,7 @@ Partial Public Class frmEMRDesInput
             saup = Trim(DtR("doctor_saup") & "")
             ' Rows with the flag '1' check the Setup38 and Setup39 databases with True. All other
             ' rows check the GdiskDir and DiskDir databases with False.
-            If Trim(Trim(DtR("doctor_hanbang") & "")) = "1" Then 'hanbang
+            If Trim(DtR("doctor_hanbang") & "") = "1" Then 'hanbang
                 ' The database name is the prefix followed directly by the unit code, with no
                 ' separator.
                 fname = WSREC.Setup38 & saup

@@ -218,13 +218,12 @@ Partial Public Class frmEMRDesInput
 			' Keeps the form repainting so the progress bar moves during long deletes.
 			Application.DoEvents()
 			K = K + 1
-			cl_auto = Trim(( DR("cl_auto")) & "")
+			cl_auto = Trim(DR("cl_auto") & "")
 			' Attribute rows go before their certificatelist row, so no attribute row is left
 			' pointing to a removed cl_auto.
 			SQL = " DELETE FROM certificatelistattr "
 			SQL = SQL & " WHERE cla_clauto = '" & EscapeSqlValue(cl_auto) & "' "
 			My_EXECUTE(myCon, SQL, WSREC.DBDir)
-			SQL = Nothing
 			SQL = " DELETE FROM certificatelist "
 			SQL = SQL & " WHERE cl_auto = '" & EscapeSqlValue(cl_auto) & "' "
 			My_EXECUTE(myCon, SQL, WSREC.DBDir)
@@ -242,8 +241,6 @@ Partial Public Class frmEMRDesInput
 		
 		Dim SQL As String
 		
-		Dim I As Integer
-		Dim K As Integer
 		Dim Saup As String
 		Dim dbNAME As String
 		Dim DR As DataRow
@@ -267,8 +264,8 @@ Partial Public Class frmEMRDesInput
 		bRtn = False
 
 		For Each DR In myDT.Rows
-			Saup = Trim(( DR("doctor_saup")) & "")
-			If Trim(Trim(( DR("doctor_hanbang")) & "")) = "1" Then
+			Saup = Trim(DR("doctor_saup") & "")
+			If Trim(DR("doctor_hanbang") & "") = "1" Then
 				dbNAME = WSREC.Setup38 & Saup
 				If chungDatabaseDestruction(Symd, Eymd, dbNAME, Saup, True, Chart) = True Then
 					bRtn = True
@@ -328,7 +325,7 @@ Partial Public Class frmEMRDesInput
 			Application.DoEvents()
 			K = K + 1
 			I = myDT.Rows.Count
-			gisTableName = Trim((DR(0)) & "")
+			gisTableName = Trim(DR(0) & "")
 			'입원번호 or 외래접수번호에 따른 차트별(환자별) 조각조각 지우기
 			'정리 Option을 이용하여 해당기간의 입원환자조각을 지우기
 			If Mid(gisTableName, 6, 6) < Microsoft.VisualBasic.Left(Symd, 6) Or Mid(gisTableName, 6, 6) > Microsoft.VisualBasic.Left(Eymd, 6) Then

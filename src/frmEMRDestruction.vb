@@ -56,13 +56,9 @@ Public Class frmEMRDestruction
 
         Dim mRow As DataRow
 
-        Dim icount As Integer
         Dim sCount As Integer
         Dim eCount As Integer
 
-        Dim tempEndDate As String
-
-        tempEndDate = ""
         mRecord = New emrDesListRecord
 
         sprList.Sheets(0).RowCount = 0
@@ -149,14 +145,12 @@ Public Class frmEMRDestruction
         Dim titleVal As String
         Dim tempVal As String
 
-        Dim a1 As String
         Dim a2 As String
 
         Dim prtDate As String
 
         Dim Lfont As String
         Dim fontL1 As String
-        Dim fontL2 As String
 
         titleVal = "의무기록파기대장"
 
@@ -207,7 +201,7 @@ Public Class frmEMRDestruction
             ' First: Specify the lowest percentage to scale your sheet.
             ' Second: Specify the highest percentage to scale your sheet.
             ' Third: Specify the tolerance to use when scaling the sheet.
-            lt.Add(New FarPoint.Win.Spread.ScaleRule(CType(1, FarPoint.Win.Spread.ResetOption), 1, 0.6F, 0.01F))
+            lt.Add(New FarPoint.Win.Spread.ScaleRule(FarPoint.Win.Spread.ResetOption.All, 1, 0.6F, 0.01F))
             .SmartPrintRules = lt
 
             ' Specify how the sheet should be divided based on its dimensions.
@@ -239,9 +233,6 @@ Public Class frmEMRDestruction
             Msg("인쇄할 데이터가 없습니다.", MessageBoxButtons.OK, 1, "")
             Exit Sub
         End If
-
-        Dim endCount As Integer
-        endCount = sprList.Sheets(0).RowCount - 1
 
         printDal = New PrintDialog
         printDal.UseEXDialog = True
