@@ -562,8 +562,7 @@ Partial Public Class frmEMRDesInput
             snTbl = Trim(drs.Item(0) & "")
 
             ' These four characters are compared with the first four characters (the year) of the
-            ' start and end dates. For example, sn2019 is kept for
-            ' 20180101–20201231.
+            ' start and end dates. For example, sn2019 is kept for 20180101–20201231.
             yyyy = Mid(snTbl, 3, 4) '' 2019.08.08(목) 환자명부테이블과 동일-_-
             ' Only names of exactly six characters with four digits after "sn" are kept.
             If Not (Len(snTbl) = 6 And IsNumeric(yyyy)) Then
