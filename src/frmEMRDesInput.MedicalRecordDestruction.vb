@@ -1,6 +1,3 @@
-Imports MySql.Data.MySqlClient
-
-
 Imports pelnodexModCommon.modCommon
 
 

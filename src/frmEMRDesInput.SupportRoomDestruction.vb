@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports MySql.Data.MySqlClient
 Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread
 Imports DevComponents.DotNetBar
